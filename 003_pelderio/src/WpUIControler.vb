@@ -1,0 +1,232 @@
+Imports Microsoft.Office.Core
+
+<System.Runtime.InteropServices.ComVisibleAttribute(False)> _
+Public Class WpUIControler
+
+    Dim _com As New WpCommon
+    Dim _wpLog As New WpLogger
+
+    ''' <summary>
+    ''' UI初期化
+    ''' </summary>
+    ''' <param name="xlsApp"></param>
+    ''' <remarks></remarks>
+    Public Sub InitializeUI(ByVal xlsApp)
+        Try
+
+            CreateContextMenu(xlsApp)
+            SetActionKey(xlsApp)
+
+        Catch ex As Exception
+            ' The exception is logged and then rethrown, so the caller still sees the failure.
+            _wpLog.ExceptionLogWrite(ex)
+            Throw
+        Finally
+            ' This clears only this method's copy of the reference; the caller's variable is
+            ' unchanged.
+            xlsApp = Nothing
+        End Try
+    End Sub
+
+    Public Sub SheetInitialize(ByVal sheet)
+        Try
+            ' The sheet is unprotected for the changes below and protected again at the end.
+            _com.SheetUnProtect(sheet)
+
+            Dim wnd = sheet.Application.ActiveWindow
+            wnd.DisplayGridlines = False
+            wnd.DisplayHeadings = False
+            wnd.DisplayWorkbookTabs = False
+            wnd = Nothing
+
+            Dim book = sheet.Parent
+            _com.DeleteTempSheet(book)
+            Runtime.InteropServices.Marshal.ReleaseComObject(book)
+            book = Nothing
+
+            _com.SheetProtect(sheet)
+
+        Catch ex As Exception
+            _wpLog.ExceptionLogWrite(ex)
+            Throw
+        Finally
+            sheet = Nothing
+        End Try
+    End Sub
+
+    Public Sub DeleteTempSheet(ByVal book)
+        Try
+            _com.DeleteTempSheet(book)
+        Catch ex As Exception
+            _wpLog.ExceptionLogWrite(ex)
+            Throw
+        Finally
+            book = Nothing
+        End Try
+    End Sub
+
+    '-----------------------------------
+    ' コンテキストメニューの生成
+    '-----------------------------------
+    Private Sub CreateContextMenu(ByVal xlsApp)
+        Dim cb
+
+        For Each cb In xlsApp.CommandBars("Cell").Controls
+            ' Every built-in cell-menu control except IDs 855, 19, 21 and 22 is removed.
+            ' Temporary:=True means Excel brings the removed controls back in the next session.
+            If (cb.ID <> 855) And (cb.ID <> 19) And (cb.ID <> 21) And (cb.ID <> 22) Then
+                cb.Delete(Temporary:=True)
+            ElseIf cb.ID = 19 Then
+                ' ID 19 is kept but loses its group divider, so no separator line is drawn above
+                ' it.
+                cb.BeginGroup = False
+            End If
+        Next
+
+        ' Positions 1 to 12 are filled in ascending order, so each new item lands after the
+        ' previous one and the kept built-ins follow from position 13. Adding or reordering items
+        ' means renumbering every later Before value.
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=1, Temporary:=True)
+        With cb
+            ' ChrW(12288) is the full-width ideographic space. The shortcut text is display only;
+            ' the real binding is in SetActionKey, so keep the two in step.
+            .Caption = "工程線" & ChrW(12288) & "Ctrl+K"
+            ' The right-click action runs a separate macro from the Ctrl+K key, which runs
+            ' ChoiseKouteiItem.
+            .OnAction = "ChoiseKouteiItem_RightClick"
+        End With
+
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=2, Temporary:=True)
+        With cb
+            .Caption = "ネットワーク線" & ChrW(12288) & "Ctrl+N"
+            .OnAction = "ChoiseNetworkItem_RightClick"
+        End With
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=3, Temporary:=True)
+        With cb
+            .Caption = "工程線消去" & ChrW(12288) & "Ctrl+D"
+            .OnAction = "DeleteKouteiLine"
+            .BeginGroup = True
+        End With
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=4, Temporary:=True)
+        With cb
+            .Caption = "ネットワーク線消去" & ChrW(12288) & "Ctrl+R"
+            .OnAction = "DeleteNetworkLine"
+        End With
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=5, Temporary:=True)
+        With cb
+            .Caption = "シンボル消去" & ChrW(12288) & "Ctrl+F"
+            .OnAction = "DeleteSymbol"
+        End With
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=6, Temporary:=True)
+        With cb
+            .Caption = "工程線＆シンボル消去" & ChrW(12288) & "Ctrl+G"
+            .OnAction = "DeleteKouteiObjectAll"
+        End With
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=7, Temporary:=True)
+        With cb
+            .Caption = "行挿入" & ChrW(12288) & "Ctrl+I"
+            .OnAction = "RowInsert"
+            .BeginGroup = True
+        End With
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=8, Temporary:=True)
+        With cb
+            .Caption = "行削除" & ChrW(12288) & "Ctrl+Y"
+            .OnAction = "RowDelete"
+        End With
+
+        Dim cbItem
+        'そのセルが網掛け休日か？
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Type:=MsoControlType.msoControlPopup, Before:=9, Temporary:=True)
+        With cb
+            .Caption = "休日網掛 (&a) "
+            .BeginGroup = True
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "網掛け"
+            cbItem.OnAction = "AmikakeHoliday"
+
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "網掛け消去"
+            cbItem.OnAction = "AmikakeHolidayDelete"
+        End With
+
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Type:=MsoControlType.msoControlPopup, Before:=10, Temporary:=True)
+        With cb
+            .Caption = "行罫線 (&s) "
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "２行毎に引く"
+            cbItem.OnAction = "WriteRowSepLine2"
+
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "３行毎に引く"
+            cbItem.OnAction = "WriteRowSepLine3"
+
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "４行毎に引く"
+            cbItem.OnAction = "WriteRowSepLine4"
+
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "６行毎に引く"
+            cbItem.OnAction = "WriteRowSepLine6"
+
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "全ての行罫線を消去"
+            cbItem.OnAction = "DeleteRowSepAll"
+
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "選択セルの下部に罫線を引く"
+            cbItem.OnAction = "WriteRowSepSelection"
+
+            cbItem = .Controls.Add(Temporary:=True)
+            cbItem.Caption = "選択セルの下部の罫線を消去"
+            cbItem.OnAction = "DeleteRowSepSelection"
+        End With
+
+
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=11, Temporary:=True)
+        With cb
+            .Caption = "書式を除いてコピー" & ChrW(12288) & "Ctrl+Shift+C"
+            .OnAction = "ItemCopy"
+            .BeginGroup = True
+        End With
+
+        cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=12, Temporary:=True)
+        With cb
+            .Caption = "書式を除いて貼り付け" & ChrW(12288) & "Ctrl+Shift+V"
+            .OnAction = "ItemPaste"
+        End With
+    End Sub
+
+    '-----------------------------------
+    ' アクションキーの設定
+    '-----------------------------------
+    Public Sub SetActionKey(ByVal xlsApp)
+        ' In OnKey, ^ means Ctrl and + means Shift. These bindings replace Excel's own Ctrl
+        ' shortcuts while they are in effect.
+        xlsApp.OnKey("^k", "ChoiseKouteiItem")
+        xlsApp.OnKey("^n", "ChoiseNetworkItem")
+
+        ' These keys have no menu entry.
+        xlsApp.OnKey("^l", "WriteKouteiLineSolidDot")
+        xlsApp.OnKey("^j", "WriteKouteiLineSolid")
+        xlsApp.OnKey("^t", "WriteKouteiLineDot")
+        xlsApp.OnKey("^h", "WriteSymbolLeft")
+        xlsApp.OnKey("^o", "WriteSymbolRight")
+
+        xlsApp.OnKey("^d", "DeleteKouteiLine")
+        xlsApp.OnKey("^r", "DeleteNetworkLine")
+        xlsApp.OnKey("^f", "DeleteSymbol")
+        xlsApp.OnKey("^g", "DeleteKouteiObjectAll")
+
+        xlsApp.OnKey("^i", "RowInsert")
+        xlsApp.OnKey("^y", "RowDelete")
+
+        xlsApp.OnKey("^+c", "ItemCopy")
+        xlsApp.OnKey("^+v", "ItemPaste")
+
+        xlsApp.OnKey("^+z", "ObjectUndo")
+
+        xlsApp.OnKey("^q", "BookSaveClose")
+        xlsApp.OnKey("^+q", "BookUnSaveClose")
+
+    End Sub
+End Class

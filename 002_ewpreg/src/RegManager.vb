@@ -69,7 +69,7 @@ Public Class RegManager
     End Sub
 
     Public Shared Sub WriteTrialCount()
-        ReadTaikenKaisu()
+        WriteTaikenKaisu(ReadTaikenKaisu() + 1)
     End Sub
 
     ''' <summary>

@@ -150,15 +150,15 @@ Friend Class WpFunction
         Dim rngSpanCount As Integer
 
         Select Case rowDivType
-            Case WpRowDivideType.WpRowDivideAll, WpRowDivideType.WpRowDivideDeleteUnderLine
+            Case WpRowDivideType.WpRowDivideUnderLine, WpRowDivideType.WpRowDivideDeleteUnderLine
                 ' Uses the active cell's row, not a passed selection.
                 Dim row As Integer = sheet.Application.ActiveWindow.ActiveCell.Row
                 DrawGyouKeisen(sheet.Range(sheet.Cells(row, shtProp.DetailAreaColStartIdx) _
                                    , sheet.Cells(row _
                                                 , shtProp.MainDrawAreaColEndIdx)) _
                                         , rowDivType = WpRowDivideType.WpRowDivideDeleteUnderLine)
-            Case WpRowDivideType.WpRowDivide5, WpRowDivideType.WpRowDivide10, _
-                    WpRowDivideType.WpRowDivide15, WpRowDivideType.WpRowDivideMonth
+            Case WpRowDivideType.WpRowDivide2Line, WpRowDivideType.WpRowDivide3Line, _
+                    WpRowDivideType.WpRowDivide4Line, WpRowDivideType.WpRowDivide6Line
                 rngSpanCount = 0
                 ' The last main row is excluded, so its bottom border is never drawn or removed
                 ' here.
@@ -166,8 +166,8 @@ Friend Class WpFunction
                     To shtProp.MainDrawAreaRowEndIdx - 1
                     rngSpanCount += 1
                     ' The enum member's numeric value doubles as the row interval, so a hairline
-                    ' goes under every N-th row. With main rows 10 to 40 and span 5, lines go
-                    ' under rows 14, 19, 24, 29, 34 and 39.
+                    ' goes under every N-th row. With main rows 10 to 40 and span 6, lines go
+                    ' under rows 15, 21, 27, 33 and 39.
                     If (rngSpanCount = rowDivType) Then
                         DrawGyouKeisen(sheet.Range(sheet.Cells(currentRowIdx _
                                                        , shtProp.DetailAreaColStartIdx) _
@@ -177,8 +177,7 @@ Friend Class WpFunction
                         rngSpanCount = 0
                     End If
                 Next
-            Case WpRowDivideType.WpRowDivideHoliday
-            Case WpRowDivideType.WpRowDivideLineAbove
+            Case WpRowDivideType.WpRowDivideDeleteAllLine
                 For currentRowIdx = shtProp.MainDrawAreaRowStartIdx _
                     To shtProp.MainDrawAreaRowEndIdx - 1
 

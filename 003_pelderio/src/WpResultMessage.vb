@@ -3,12 +3,10 @@ Option Explicit On
 Imports System
 
 ''' <summary>
-''' The Guid must equal ClassId. Changing any of these GUIDs breaks COM clients registered against
-''' them.
+''' ComClass takes ClassId, InterfaceId and EventsId in that order and emits the class's Guid from
+''' ClassId. Changing any of these GUIDs breaks COM clients registered against them.
 ''' </summary>
-<System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None), _
- System.Runtime.InteropServices.Guid("98A8DA53-E12F-413B-9E1E-E266A27EC1BD"), _
- Microsoft.VisualBasic.ComClass("98A8DA53-E12F-413B-9E1E-E266A27EC1BD", _
+<Microsoft.VisualBasic.ComClass("98A8DA53-E12F-413B-9E1E-E266A27EC1BD", _
                                 "E310DF1E-B193-4A21-95FA-A820B638061D", _
                                 "C4BA8AED-50C6-4D22-A7A9-7B82387016D2")> _
 Public Class WpResultMessage

@@ -35,6 +35,10 @@ Module Program
             Console.WriteLine("usage: ExcelHost.exe <macro> [range] [argument]")
             Return 2
         End If
+        ' The add-in is made for Japanese Excel: dates as yyyy/MM/dd, Japanese weekday names. The
+        ' output stays UTF-8 whatever the culture's code page.
+        Console.OutputEncoding = New Text.UTF8Encoding(False)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
         Dim app As Object = CreateObject("Excel.Application")
         Dim book As Object = TemplateBook.Create(app)
         Dim sheet As Object = book.Sheets("工程表")

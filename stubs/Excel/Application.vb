@@ -23,7 +23,6 @@ Public Class Application
     Public ReadOnly Property ActiveWindow As Window
     Public Property ScreenUpdating As Boolean = True
     Public Property DisplayAlerts As Boolean = True
-    Public Property Visible As Boolean
     Private _selection As Object
 
     ''' <summary>What was selected last; before any selection, A1 of the active sheet.</summary>
@@ -37,7 +36,7 @@ Public Class Application
         End Set
     End Property
 
-    Public Property ActiveWorkbook As Workbook
+    Friend Property ActiveWorkbook As Workbook
 
     ''' <summary>The user's pick in the next file dialog: a path, or False for Cancel.</summary>
     Public Property FileDialogAnswer As Object = False
@@ -150,13 +149,6 @@ Public Class Workbooks
     Public ReadOnly Property Count As Integer
         Get
             Return _books.Count
-        End Get
-    End Property
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Workbook
-        Get
-            If TypeOf Index Is String Then Return _books.First(Function(b) b.Name = CStr(Index))
-            Return _books(CInt(Index) - 1)
         End Get
     End Property
 

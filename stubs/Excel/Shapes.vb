@@ -146,12 +146,6 @@ Public Class Shape
     Public ReadOnly Property Fill As New FillFormat()
     Public ReadOnly Property ThreeD As New ThreeDFormat()
 
-    Public ReadOnly Property Parent As Worksheet
-        Get
-            Return _sheet
-        End Get
-    End Property
-
     Private ReadOnly Property Box As RectangleF
         Get
             If _points IsNot Nothing Then
@@ -205,13 +199,7 @@ Public Class Shape
         End Get
     End Property
 
-    ''' <summary>1 is the back; msoSendToBack (1) moves the shape there, msoBringToFront (0) to the front.</summary>
-    Public ReadOnly Property ZOrderPosition As Integer
-        Get
-            Return _sheet.ShapeList.IndexOf(Me) + 1
-        End Get
-    End Property
-
+    ''' <summary>msoSendToBack (1) puts the shape first, at the back; msoBringToFront (0) last.</summary>
     Public Sub ZOrder(ByVal ZOrderCmd As Integer)
         _sheet.ShapeList.Remove(Me)
         _sheet.ShapeList.Insert(If(ZOrderCmd = 1, 0, _sheet.ShapeList.Count), Me)

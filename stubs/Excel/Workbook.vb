@@ -17,12 +17,6 @@ Public Class Workbook
     Public ReadOnly Property Name As String
     Public Property Saved As Boolean
 
-    Public ReadOnly Property Parent As Application
-        Get
-            Return Application
-        End Get
-    End Property
-
     Public Property ActiveSheet As Worksheet
         Get
             Return If(SheetList.Contains(_activeSheet), _activeSheet, SheetList.First(Function(s) s.Visible))
@@ -119,12 +113,6 @@ Public Class Names
         Return added
     End Function
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return Members().Count
-        End Get
-    End Property
-
     ''' <summary>By number, by full name ("Sheet!Name" for a local one) or by the short name of this scope.</summary>
     Default Public ReadOnly Property Item(ByVal Index As Object) As Name
         Get
@@ -163,12 +151,6 @@ Public Class Name
     Public ReadOnly Property RefersTo As String
         Get
             Return "=" & Target.Sheet.Name & "!" & Target.Address()
-        End Get
-    End Property
-
-    Public ReadOnly Property RefersToRange As Range
-        Get
-            Return Target
         End Get
     End Property
 

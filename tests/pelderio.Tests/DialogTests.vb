@@ -82,14 +82,29 @@ Public Class DialogTests
         Assert.Equal("壁面ボード補修", word)
     End Sub
 
+    Private ReadOnly _logFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "excelworkplan", "excelworkplanlog.log")
+
     <Fact>
     Public Sub ExceptionIsWrittenToTheLog()
         Dim mark As String = "log test " & Guid.NewGuid().ToString()
         Call New WpLogger().ExceptionLogWrite(New InvalidOperationException(mark))
-        Dim logFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "excelworkplan", "excelworkplanlog.log")
-        Using reader As New StreamReader(New FileStream(logFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+        Using reader As New StreamReader(New FileStream(_logFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
             Assert.Contains(mark, reader.ReadToEnd())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogThatCannotBeWrittenShowsTheErrorWindow()
+        Dim shown As String = Nothing
+        Answer(Of FrmMessage)(Sub(f)
+                                  shown = f.TxtMessage.Text
+                                  f.Close()
+                              End Sub)
+        Using New FileStream(_logFile, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+            Call New WpLogger().ExceptionLogWrite(New InvalidOperationException("not logged"))
+        End Using
+        Assert.StartsWith("例外ログの書き込みに失敗。", shown)
+        Assert.Contains("ログに出力しようとした例外 not logged", shown)
     End Sub
 
 End Class

@@ -132,14 +132,14 @@ Public Class Range
         End Get
     End Property
 
-    ''' <summary>The cells of the range, made where they do not exist yet.</summary>
-    Friend Iterator Function CellsIn() As IEnumerable(Of Cell)
+    ''' <summary>Sets something on every cell of the range, making the cells that do not exist yet.</summary>
+    Friend Sub SetEach(ByVal setter As Action(Of Cell))
         For r As Integer = R1 To R2
             For c As Integer = C1 To C2
-                Yield Sheet.GetCell(r, c, True)
+                setter(Sheet.GetCell(r, c, True))
             Next
         Next
-    End Function
+    End Sub
 
     ''' <summary>The first cell, or an empty one with Excel's default formats.</summary>
     Friend Function FirstCell() As Cell
@@ -153,9 +153,7 @@ Public Class Range
         End Get
         Set(ByVal value As Object)
             Sheet.CheckContents()
-            For Each c As Cell In CellsIn()
-                c.Value = value
-            Next
+            SetEach(Sub(c) c.Value = value)
         End Set
     End Property
 
@@ -206,9 +204,7 @@ Public Class Range
 
     Public Sub ClearContents()
         Sheet.CheckContents()
-        For Each c As Cell In CellsIn()
-            c.Value = Nothing
-        Next
+        SetEach(Sub(c) c.Value = Nothing)
     End Sub
 
     ''' <summary>Puts a snapshot of the cells, values and formats, on the clipboard.</summary>
@@ -278,9 +274,7 @@ Public Class Interior
             Return _range.FirstCell().Pattern
         End Get
         Set(ByVal value As Integer)
-            For Each c As Cell In _range.CellsIn()
-                c.Pattern = value
-            Next
+            _range.SetEach(Sub(c) c.Pattern = value)
         End Set
     End Property
 
@@ -289,9 +283,7 @@ Public Class Interior
             Return _range.FirstCell().PatternColor
         End Get
         Set(ByVal value As Integer)
-            For Each c As Cell In _range.CellsIn()
-                c.PatternColor = value
-            Next
+            _range.SetEach(Sub(c) c.PatternColor = value)
         End Set
     End Property
 End Class
@@ -312,9 +304,7 @@ Public Class Font
             Return _range.FirstCell().FontColor
         End Get
         Set(ByVal value As Integer)
-            For Each c As Cell In _range.CellsIn()
-                c.FontColor = value
-            Next
+            _range.SetEach(Sub(c) c.FontColor = value)
         End Set
     End Property
 
@@ -329,9 +319,7 @@ Public Class Font
                     c.FontName = Nothing
                 Next
             Else
-                For Each c As Cell In _range.CellsIn()
-                    c.FontName = value
-                Next
+                _range.SetEach(Sub(c) c.FontName = value)
             End If
         End Set
     End Property
@@ -354,10 +342,10 @@ Public Class Border
     End Function
 
     Private Sub SetEdge(ByVal part As Integer, ByVal value As Integer)
-        For Each c As Cell In _range.CellsIn()
-            If Not c.Borders.ContainsKey(_index) Then c.Borders(_index) = New Integer() {-4142, 2}
-            c.Borders(_index)(part) = value
-        Next
+        _range.SetEach(Sub(c)
+                           If Not c.Borders.ContainsKey(_index) Then c.Borders(_index) = New Integer() {-4142, 2}
+                           c.Borders(_index)(part) = value
+                       End Sub)
     End Sub
 
     Public Property LineStyle As Integer

@@ -47,7 +47,7 @@ Friend Class WpCommon
     Friend Sub ReleaseComObjectRosary(ByVal obj As Object)
         ' Drops every runtime reference to the COM object, so obj must not be used after this
         ' call.
-        Runtime.InteropServices.Marshal.FinalReleaseComObject(obj)
+        If Runtime.InteropServices.Marshal.IsComObject(obj) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(obj)
 
     End Sub
 
@@ -142,8 +142,8 @@ Friend Class WpCommon
             xlsApp.Quit()
         End If
 
-        Runtime.InteropServices.Marshal.ReleaseComObject(xlsApps)
-        Runtime.InteropServices.Marshal.ReleaseComObject(xlsApp)
+        If Runtime.InteropServices.Marshal.IsComObject(xlsApps) Then Runtime.InteropServices.Marshal.ReleaseComObject(xlsApps)
+        If Runtime.InteropServices.Marshal.IsComObject(xlsApp) Then Runtime.InteropServices.Marshal.ReleaseComObject(xlsApp)
         xlsApps = Nothing
         xlsApp = Nothing
 
@@ -356,8 +356,8 @@ Friend Class WpCommon
             Next
 
         Finally
-            If shps IsNot Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(shps)
-            If shps IsNot Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(sht)
+            If shps IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(shps) Then Runtime.InteropServices.Marshal.ReleaseComObject(shps)
+            If shps IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(sht) Then Runtime.InteropServices.Marshal.ReleaseComObject(sht)
             shps = Nothing
             sht = Nothing
         End Try

@@ -1219,7 +1219,7 @@ Friend Class WpDraw
                 ' interop reference is dropped as each item is processed, not when the collection
                 ' is collected.
                 item.Delete()
-                If item IsNot Nothing Then Marshal.ReleaseComObject(item)
+                If item IsNot Nothing AndAlso Marshal.IsComObject(item) Then Marshal.ReleaseComObject(item)
                 item = Nothing
             Next
 
@@ -1244,7 +1244,7 @@ Friend Class WpDraw
         Try
             For Each item In itemsForDelete
                 item.Delete()
-                If item IsNot Nothing Then Marshal.ReleaseComObject(item)
+                If item IsNot Nothing AndAlso Marshal.IsComObject(item) Then Marshal.ReleaseComObject(item)
                 item = Nothing
             Next
 
@@ -1268,7 +1268,7 @@ Friend Class WpDraw
         Try
             For Each item In itemsForDelete
                 item.Delete()
-                If item IsNot Nothing Then Marshal.ReleaseComObject(item)
+                If item IsNot Nothing AndAlso Marshal.IsComObject(item) Then Marshal.ReleaseComObject(item)
                 item = Nothing
             Next
 
@@ -1300,17 +1300,17 @@ Friend Class WpDraw
 
             For Each items In KouteiLines
                 items.Delete()
-                If items IsNot Nothing Then Marshal.ReleaseComObject(items)
+                If items IsNot Nothing AndAlso Marshal.IsComObject(items) Then Marshal.ReleaseComObject(items)
                 items = Nothing
             Next
             For Each items In NetworkLines
                 items.Delete()
-                If items IsNot Nothing Then Marshal.ReleaseComObject(items)
+                If items IsNot Nothing AndAlso Marshal.IsComObject(items) Then Marshal.ReleaseComObject(items)
                 items = Nothing
             Next
             For Each items In Symbols
                 items.Delete()
-                If items IsNot Nothing Then Marshal.ReleaseComObject(items)
+                If items IsNot Nothing AndAlso Marshal.IsComObject(items) Then Marshal.ReleaseComObject(items)
                 items = Nothing
             Next
 

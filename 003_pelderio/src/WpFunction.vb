@@ -446,7 +446,7 @@ Friend Class WpFunction
         rng = _sheet.Range(_sheet.Cells(selStartRow, copyColStart) _
                          , _sheet.Cells(selEndRow, copyColEnd))
         rng.Insert(Shift:=WpStyles.XlDirection.xlDown, CopyOrigin:=WpStyles.XlInsertFormatOrigin.xlFormatFromLeftOrAbove)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
+        If System.Runtime.InteropServices.Marshal.IsComObject(rng) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
         rng = Nothing
 
         ' 工程表枠の外に押し出された行
@@ -465,7 +465,7 @@ Friend Class WpFunction
 
         ' セルを削除後シフトアップ
         rng.Delete(Shift:=WpStyles.XlDirection.xlUp)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
+        If System.Runtime.InteropServices.Marshal.IsComObject(rng) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
         rng = Nothing
 
         ' 挿入した行を選択
@@ -513,7 +513,7 @@ Friend Class WpFunction
         _wpDraw.DeleteRangeAll(rng)
         ' セルを削除後シフトアップ
         rng.Delete(Shift:=WpStyles.XlDirection.xlUp)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
+        If System.Runtime.InteropServices.Marshal.IsComObject(rng) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
         rng = Nothing
 
         ' 工程表枠の末尾に、削除した行数分を挿入する
@@ -526,7 +526,7 @@ Friend Class WpFunction
         rng = _sheet.Range(_sheet.Cells(dstStartRow, copyColStart) _
                          , _sheet.Cells(dstEndRow, copyColEnd))
         rng.Insert(Shift:=WpStyles.XlDirection.xlDown, CopyOrigin:=WpStyles.XlInsertFormatOrigin.xlFormatFromLeftOrAbove)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
+        If System.Runtime.InteropServices.Marshal.IsComObject(rng) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
         rng = Nothing
 
 
@@ -603,7 +603,7 @@ Friend Class WpFunction
                     ' セルに合わせて移動する（大きさは変更しない）
                     objShape.Placement = WpStyles.XlPlacement.xlMove
                     objShape.PrintObject = True
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(objShape)
+                    If System.Runtime.InteropServices.Marshal.IsComObject(objShape) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objShape)
                     objShape = Nothing
                 Catch exNative As Exception
                     ' Any insert failure is rethrown with the file path, keeping the original as
@@ -614,7 +614,7 @@ Friend Class WpFunction
             End If
 
         Finally
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
+            If System.Runtime.InteropServices.Marshal.IsComObject(app) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
             app = Nothing
         End Try
 

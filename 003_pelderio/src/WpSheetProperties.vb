@@ -470,7 +470,7 @@ Friend Class WpSheetProperties
 
             End Try
 
-            If ptr Is Nothing Then
+            If ptr Is Nothing AndAlso Marshal.IsComObject(ptr) Then
                 Marshal.ReleaseComObject(ptr)
                 ptr = Nothing
             End If
@@ -498,7 +498,7 @@ Friend Class WpSheetProperties
                 If "InboxforDay".Equals(Left(address, Len("InboxforDay"))) Then
                     col.Add(ptr.Name)
                 End If
-                Marshal.ReleaseComObject(ptr)
+                If Marshal.IsComObject(ptr) Then Marshal.ReleaseComObject(ptr)
                 ptr = Nothing
             Catch
 
@@ -509,7 +509,7 @@ Friend Class WpSheetProperties
         For Each address In col
             ptr = sheet.Names(address)
             ptr.Delete()
-            Marshal.ReleaseComObject(ptr)
+            If Marshal.IsComObject(ptr) Then Marshal.ReleaseComObject(ptr)
             ptr = Nothing
         Next
         col = Nothing
@@ -566,14 +566,14 @@ Friend Class WpSheetProperties
         cSh.Names.Add(Name:="DispFinishDate", RefersToR1C1:=SetAreaIdx(sheet, dispFinishDateRng))
         cSh.Names.Add(Name:="DetailArea", RefersToR1C1:=SetAreaIdx(sheet, detailAreaRng))
         cSh.Names.Add(Name:="MainDrawArea", RefersToR1C1:=SetAreaIdx(sheet, mainDrawAreaRng))
-        Marshal.ReleaseComObject(dispDayRng)
-        Marshal.ReleaseComObject(dispMonthRng)
-        Marshal.ReleaseComObject(dispWeekRng)
-        Marshal.ReleaseComObject(dispCreateDeteRng)
-        Marshal.ReleaseComObject(dispStartDateRng)
-        Marshal.ReleaseComObject(dispFinishDateRng)
-        Marshal.ReleaseComObject(detailAreaRng)
-        Marshal.ReleaseComObject(mainDrawAreaRng)
+        If Marshal.IsComObject(dispDayRng) Then Marshal.ReleaseComObject(dispDayRng)
+        If Marshal.IsComObject(dispMonthRng) Then Marshal.ReleaseComObject(dispMonthRng)
+        If Marshal.IsComObject(dispWeekRng) Then Marshal.ReleaseComObject(dispWeekRng)
+        If Marshal.IsComObject(dispCreateDeteRng) Then Marshal.ReleaseComObject(dispCreateDeteRng)
+        If Marshal.IsComObject(dispStartDateRng) Then Marshal.ReleaseComObject(dispStartDateRng)
+        If Marshal.IsComObject(dispFinishDateRng) Then Marshal.ReleaseComObject(dispFinishDateRng)
+        If Marshal.IsComObject(detailAreaRng) Then Marshal.ReleaseComObject(detailAreaRng)
+        If Marshal.IsComObject(mainDrawAreaRng) Then Marshal.ReleaseComObject(mainDrawAreaRng)
         dispDayRng = Nothing
         dispMonthRng = Nothing
         dispWeekRng = Nothing
@@ -582,7 +582,7 @@ Friend Class WpSheetProperties
         dispFinishDateRng = Nothing
         detailAreaRng = Nothing
         mainDrawAreaRng = Nothing
-        Marshal.ReleaseComObject(cSh)
+        If Marshal.IsComObject(cSh) Then Marshal.ReleaseComObject(cSh)
         cSh = Nothing
     End Sub
 

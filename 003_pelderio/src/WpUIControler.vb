@@ -41,7 +41,7 @@ Public Class WpUIControler
 
             Dim book = sheet.Parent
             _com.DeleteTempSheet(book)
-            Runtime.InteropServices.Marshal.ReleaseComObject(book)
+            If Runtime.InteropServices.Marshal.IsComObject(book) Then Runtime.InteropServices.Marshal.ReleaseComObject(book)
             book = Nothing
 
             _com.SheetProtect(sheet)

@@ -1,9 +1,11 @@
 ' The host's part: what the schedule workbook and Excel do with pelderio, done on the Excel
 ' stand-in. It builds a book with a 工程表 sheet laid out like a template, creates
 ' CreateObject("pelderio.WpPablic") and a WpUIControler, runs InitializeUI, then runs one macro on
-' a range, the way the workbook's macros call pelderio, and prints what the book holds afterwards.
+' a range, or several in order on the same book, the way the workbook's macros call pelderio, and
+' prints what the book holds after the last one.
 '
-' Run: mono ExcelHost.exe <macro> [range, A1 address] [argument]
+' Run: mono ExcelHost.exe <macro> [range, A1 address] [argument] [+ <macro> [range] [argument] ...]
+'   " + " separates the calls, for example: WriteKouteiLineSolid F10:J10 + DeleteKouteiLine F10:H10
 '   macro: a name that WpUIControler registers with OnAction or OnKey (WriteKouteiLineSolid,
 '   AmikakeHoliday, WriteRowSepLine3, ItemCopy …), or, for the calls the workbook's ribbon makes,
 '   the WpPablic method's own name (WpSetDates, WpHyoudaiKotei, WpDraw …).
@@ -31,8 +33,12 @@ Module Program
         {"BookSaveClose", {"WpBookSaveClose"}}, {"BookUnSaveClose", {"WpBookUnSaveClose"}}}
 
     Function Main(ByVal args As String()) As Integer
-        If args.Length = 0 Then
-            Console.WriteLine("usage: ExcelHost.exe <macro> [range] [argument]")
+        Dim calls As New List(Of List(Of String)) From {New List(Of String)}
+        For Each arg As String In args
+            If arg = "+" Then calls.Add(New List(Of String)) Else calls.Last().Add(arg)
+        Next
+        If calls.Any(Function(c) c.Count = 0) Then
+            Console.WriteLine("usage: ExcelHost.exe <macro> [range] [argument] [+ <macro> [range] [argument] ...]")
             Return 2
         End If
         ' The add-in is made for Japanese Excel: dates as yyyy/MM/dd, Japanese weekday names. The
@@ -41,17 +47,28 @@ Module Program
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
         Dim app As Object = CreateObject("Excel.Application")
         Dim book As Object = TemplateBook.Create(app)
-        Dim sheet As Object = book.Sheets("工程表")
         Dim pablic As Object = CreateObject("pelderio.WpPablic")
         Dim ui As New pelderio.WpUIControler()
         ui.InitializeUI(app)
 
+        Dim before As Dictionary(Of Long, String) = CellStates(book.Sheets("工程表"))
+        For Each macroCall As List(Of String) In calls
+            If Not RunMacro(macroCall.ToArray(), app, book, pablic) Then Return 2
+        Next
+        ' An undo swaps the sheet for its copy, so the 工程表 sheet is looked up again.
+        PrintBook(app, book, book.Sheets("工程表"), before)
+        Return 0
+    End Function
+
+    ''' <summary>Runs one macro call (its name, range and argument) on the book and prints it and its result.</summary>
+    Private Function RunMacro(ByVal args As String(), ByVal app As Object, ByVal book As Object, ByVal pablic As Object) As Boolean
+        Dim sheet As Object = book.Sheets("工程表")
         Dim macro As String = args(0)
         Dim target As String() = If(Macros.ContainsKey(macro), Macros(macro), {macro})
         Dim method As MethodInfo = GetType(pelderio.WpPablic).GetMethod(target(0))
         If method Is Nothing Then
             Console.WriteLine("unknown macro: {0}", macro)
-            Return 2
+            Return False
         End If
         Dim registered As Boolean = app.KeyMacros.ContainsValue(macro) OrElse MenuActions(app.CommandBars("Cell").Controls).Contains(macro)
         Dim extra As String = If(target.Length > 1, target(1), If(args.Length > 2, args(2), Nothing))
@@ -59,7 +76,6 @@ Module Program
 
         Dim rng As Object = sheet.Range(If(args.Length > 1, args(1), "F10"))
         rng.Select()
-        Dim before As Dictionary(Of Long, String) = CellStates(sheet)
         Dim values As Object() = method.GetParameters().Select(Function(p) Argument(p, app, book, sheet, rng, extra)).ToArray()
         Console.WriteLine("{0} -> WpPablic.{1}({2}){3}", macro, method.Name, String.Join(", ", values.Select(AddressOf Describe)),
                           If(registered, "  [registered by WpUIControler]", ""))
@@ -73,8 +89,7 @@ Module Program
         Catch ex As TargetInvocationException
             Console.WriteLine("exception: {0}: {1}", ex.InnerException.GetType().Name, ex.InnerException.Message)
         End Try
-        PrintBook(app, book, sheet, before)
-        Return 0
+        Return True
     End Function
 
     ''' <summary>What the macro passes for each parameter of the method.</summary>

@@ -157,6 +157,18 @@ Public Class Shape
         End Get
     End Property
 
+    Friend Sub MoveDown(ByVal dy As Single)
+        If _points IsNot Nothing Then
+            For i As Integer = 0 To _points.Length - 1
+                _points(i).Y += dy
+            Next
+        ElseIf _members IsNot Nothing Then
+            _members.ForEach(Sub(m) m.MoveDown(dy))
+        Else
+            _box.Y += dy
+        End If
+    End Sub
+
     Public ReadOnly Property Left As Single
         Get
             Return Box.Left

@@ -60,14 +60,13 @@ Public Class Workbook
     End Sub
 
     ''' <summary>
-    ''' Saves first when SaveChanges is True. The book leaves the application's workbooks. It
-    ''' answers True, as pelderio's CloseBook reads the result of Close.
+    ''' Saves first when SaveChanges is True. The book leaves the application's workbooks. As in
+    ''' Excel, Close answers nothing.
     ''' </summary>
-    Public Function Close(Optional ByVal SaveChanges As Object = Nothing) As Boolean
+    Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
         If SaveChanges IsNot Nothing AndAlso CBool(SaveChanges) Then Save()
         Application.Workbooks.Remove(Me)
-        Return True
-    End Function
+    End Sub
 
     ''' <summary>The range of "=Sheet!R1C1:R2C2", "=Sheet!$A$1:$B$2" or an address on the given sheet.</summary>
     Friend Function Reference(ByVal text As String, ByVal sheet As Worksheet) As Range

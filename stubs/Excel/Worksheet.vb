@@ -239,7 +239,11 @@ Public Class Worksheet
         Return shape
     End Function
 
-    ''' <summary>Moves the cells of columns c1..c2 from row fromRow down by delta rows (up when negative).</summary>
+    ''' <summary>
+    ''' Moves the cells of columns c1..c2 from row fromRow down by delta rows (up when negative), and
+    ''' with them the shapes that lie within those columns from that row on, unless they are free
+    ''' floating (Placement xlFreeFloating, 3).
+    ''' </summary>
     Friend Sub MoveCells(ByVal fromRow As Integer, ByVal c1 As Integer, ByVal c2 As Integer, ByVal delta As Integer)
         Dim moving = CellMap.Where(Function(p) p.Key \ (MaxColumn + 1) >= fromRow AndAlso p.Key Mod (MaxColumn + 1) >= c1 AndAlso p.Key Mod (MaxColumn + 1) <= c2).ToList()
         For Each p In moving
@@ -247,6 +251,10 @@ Public Class Worksheet
         Next
         For Each p In moving
             CellMap(p.Key + delta * CLng(MaxColumn + 1)) = p.Value
+        Next
+        For Each shp As Shape In ShapeList.Where(Function(s) s.Placement <> 3 AndAlso s.Top >= (fromRow - 1) * RowHeight AndAlso
+                                                     s.Left >= (c1 - 1) * ColumnWidth AndAlso s.Left + s.Width <= c2 * ColumnWidth)
+            shp.MoveDown(CSng(delta * RowHeight))
         Next
     End Sub
 End Class

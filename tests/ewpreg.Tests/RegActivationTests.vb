@@ -3,7 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' ewpreg as the launcher calls it: RegManager and RegActivationManager. Every test starts with
-''' no licence data and removes what it wrote to the registry.
+''' no licence data, and afterwards the key holds again the values it had before the test (no key
+''' when there was none), so this machine's licence and trial count stay as they were.
 ''' </summary>
 Public Class RegActivationTests
     Implements IClassFixture(Of LicenseServerFixture), IDisposable
@@ -12,13 +13,24 @@ Public Class RegActivationTests
     Private Const AuthKey As String = "wthqsxi9q5O2GnX/84Vung41u1kk9n81jL6PhaKu7XA="
 
     Private ReadOnly _req As New RegActivationManager()
+    ' The key's values before the test; Nothing when there was no key.
+    Private ReadOnly _saved As Dictionary(Of String, Object)
 
     Public Sub New()
-        Dispose()
+        Using key As RegistryKey = Registry.ClassesRoot.OpenSubKey(AuthKey)
+            If key IsNot Nothing Then _saved = key.GetValueNames().ToDictionary(Function(n) n, Function(n) key.GetValue(n))
+        End Using
+        Registry.ClassesRoot.DeleteSubKeyTree(AuthKey, False)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Registry.ClassesRoot.DeleteSubKeyTree(AuthKey, False)
+        If _saved Is Nothing Then Return
+        Using key As RegistryKey = Registry.ClassesRoot.CreateSubKey(AuthKey)
+            For Each value In _saved
+                key.SetValue(value.Key, value.Value)
+            Next
+        End Using
     End Sub
 
     Private Function ReadInfo() As Object()

@@ -54,7 +54,7 @@ Public Class SheetRuleTests
                                                                    ByVal verticalX As Single, ByVal firstVerticalTop As Single)
         Dim pablic As New WpPablic()
         Dim dash As Integer = If(drawType.ToString().EndsWith("Dot"), 11, 1)
-        Assert.Throws(Of ArgumentException)(Function() pablic.WpDraw(drawType, _sheet.Range("F10:H13")))
+        Assert.False(pablic.WpDraw(drawType, _sheet.Range("F10:H13")).IsError)
 
         Dim corner As Object = Tagged("Netwrk_").Single()
         Assert.Equal({endX, endY}, LastVertex(corner))
@@ -110,15 +110,27 @@ Public Class SheetRuleTests
         For Each s As Object In {partly, inside}
             s.AlternativeText = "Koutei_"
         Next
-        ' Each deletion releases the deleted shape, which stops the loop after the first one.
-        Assert.Throws(Of ArgumentException)(Sub() _draw.DeleteRangeKouteiLine(rng, New Collection From {partly, inside}))
+        _draw.DeleteRangeKouteiLine(rng, New Collection From {partly, inside})
         Assert.Equal({partly}, Shapes())
 
         _draw.DrawRangeLeftSymbol(_sheet.Range("L10"))
         _draw.DrawRangeLeftSymbol(_sheet.Range("F10"))
         Dim outsideSymbol As Object = Tagged("Symbol_")(1)
-        Assert.Throws(Of ArgumentException)(Sub() _draw.DeleteRangeSymbol(rng, New Collection From {outsideSymbol, Tagged("Symbol_")(0)}))
+        _draw.DeleteRangeSymbol(rng, New Collection From {outsideSymbol, Tagged("Symbol_")(0)})
         Assert.Equal({partly, outsideSymbol}, Shapes())
+    End Sub
+
+    <Fact>
+    Public Sub RowsPushedOutOfTheFrameAreDroppedAndWhatLiesBelowItStays()
+        _sheet.Range("B38").Value = "最終行"
+        _sheet.Range("B40").Value = "欄外"
+        _draw.DrawRangeKouteiLineSolid(_sheet.Range("F38:G38"))
+        _func.RowInsert(_sheet.Range("F10"))
+        Assert.Equal(New Object() {Nothing, "欄外"}, {_sheet.Range("B39").Value, _sheet.Range("B40").Value})
+        Assert.Empty(Shapes())
+
+        _func.RowDelete(_sheet.Range("F10"))
+        Assert.Equal(New Object() {"仮設工事", Nothing, "欄外"}, {_sheet.Range("B10").Value, _sheet.Range("B38").Value, _sheet.Range("B40").Value})
     End Sub
 
     <Fact>

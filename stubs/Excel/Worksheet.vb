@@ -252,8 +252,9 @@ Public Class Worksheet
         For Each p In moving
             CellMap(p.Key + delta * CLng(MaxColumn + 1)) = p.Value
         Next
-        For Each shp As Shape In ShapeList.Where(Function(s) s.Placement <> 3 AndAlso s.Top >= (fromRow - 1) * RowHeight AndAlso
-                                                     s.Left >= (c1 - 1) * ColumnWidth AndAlso s.Left + s.Width <= c2 * ColumnWidth)
+        Dim band As New Range(Me, fromRow, c1, fromRow, c2)
+        For Each shp As Shape In ShapeList.Where(Function(s) s.Placement <> 3 AndAlso s.Top >= band.Top AndAlso
+                                                     s.Left >= band.Left AndAlso s.Left + s.Width <= band.Left + band.Width)
             shp.MoveDown(CSng(delta * RowHeight))
         Next
     End Sub

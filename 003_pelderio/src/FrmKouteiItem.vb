@@ -86,7 +86,8 @@ Friend Class FrmKouteiItem
     End Sub
 
     Private Sub ItemPanel_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles box1.MouseLeave, box2.MouseLeave, box3.MouseLeave, box4.MouseLeave, box5.MouseLeave
-        CType(sender, Panel).BorderStyle = BorderStyle.FixedSingle
+        Dim tile As Panel = CType(sender, Panel)
+        If Not tile.ClientRectangle.Contains(tile.PointToClient(MousePosition)) Then tile.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
     Private Sub ItemPicture_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles img1.MouseEnter, img2.MouseEnter, img3.MouseEnter, img4.MouseEnter, img5.MouseEnter
@@ -94,6 +95,7 @@ Friend Class FrmKouteiItem
     End Sub
 
     Private Sub ItemPicture_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles img1.MouseLeave, img2.MouseLeave, img3.MouseLeave, img4.MouseLeave, img5.MouseLeave
-        CType(CType(sender, PictureBox).Parent, Panel).BorderStyle = BorderStyle.FixedSingle
+        Dim tile As Panel = CType(CType(sender, PictureBox).Parent, Panel)
+        If Not tile.ClientRectangle.Contains(tile.PointToClient(MousePosition)) Then tile.BorderStyle = BorderStyle.FixedSingle
     End Sub
 End Class

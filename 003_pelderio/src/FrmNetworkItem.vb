@@ -165,7 +165,8 @@ Friend Class FrmNetworkItem
     End Sub
 
     Private Sub ItemPanel_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles box1.MouseLeave, box2.MouseLeave, box3.MouseLeave, box4.MouseLeave, box5.MouseLeave, box0.MouseLeave, box9.MouseLeave, box8.MouseLeave, box7.MouseLeave, box6.MouseLeave, boxB.MouseLeave, boxA.MouseLeave
-        CType(sender, Panel).BorderStyle = BorderStyle.FixedSingle
+        Dim tile As Panel = CType(sender, Panel)
+        If Not tile.ClientRectangle.Contains(tile.PointToClient(MousePosition)) Then tile.BorderStyle = BorderStyle.FixedSingle
     End Sub
 
     Private Sub ItemPicture_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles img1.MouseEnter, img2.MouseEnter, img3.MouseEnter, img4.MouseEnter, img5.MouseEnter, img0.MouseEnter, img9.MouseEnter, img8.MouseEnter, img7.MouseEnter, img6.MouseEnter, imgB.MouseEnter, imgA.MouseEnter
@@ -176,6 +177,7 @@ Friend Class FrmNetworkItem
 
     Private Sub ItemPicture_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles img1.MouseLeave, img2.MouseLeave, img3.MouseLeave, img4.MouseLeave, img5.MouseLeave, img0.MouseLeave, img9.MouseLeave, img8.MouseLeave, img7.MouseLeave, img6.MouseLeave, imgB.MouseLeave, imgA.MouseLeave
 
-        CType(CType(sender, PictureBox).Parent, Panel).BorderStyle = BorderStyle.FixedSingle
+        Dim tile As Panel = CType(CType(sender, PictureBox).Parent, Panel)
+        If Not tile.ClientRectangle.Contains(tile.PointToClient(MousePosition)) Then tile.BorderStyle = BorderStyle.FixedSingle
     End Sub
 End Class

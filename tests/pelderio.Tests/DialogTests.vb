@@ -36,6 +36,16 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub PickerTileUnderThePointerKeepsItsRaisedBorderAndItsClickGivesTheItem()
+        Dim borders As New List(Of BorderStyle)
+        Answer(Of FrmKouteiItem)(Sub(f) borders.Add(RestOnTileAndClick(f.box2, f.img2)))
+        Assert.Equal(WpDrawType.WpKouteiLineDot, New WpDialogs().ShowKouteiItemChoiceDialog(0))
+        Answer(Of FrmNetworkItem)(Sub(f) borders.Add(RestOnTileAndClick(f.box2, f.img2)))
+        Assert.Equal(WpDrawType.WpNetworkLeftBottomSolid, New WpDialogs().ShowNetworkItemChoiceDialog(0))
+        Assert.Equal({BorderStyle.Fixed3D, BorderStyle.Fixed3D}, borders.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub DatesDialogReadsYyyyMMddAndFallsBackToToday()
         Dim today As Date = Date.Today
         Answer(Of FrmDates)(Sub(f) f.BtnOk.PerformClick())

@@ -44,6 +44,20 @@ Friend Module Dialogs
         target.GetType().GetMethod(onEvent, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {args})
     End Sub
 
+    ''' <summary>
+    ''' Rests the pointer on the tile, raises the leave events that Mono raises there whenever the
+    ''' tile's border changes, then clicks the tile. Gives the tile's border before the click.
+    ''' </summary>
+    Friend Function RestOnTileAndClick(ByVal tile As Panel, ByVal picture As PictureBox) As BorderStyle
+        Cursor.Position = tile.PointToScreen(New Point(tile.Width \ 2, tile.Height \ 2))
+        Raise(picture, "OnMouseEnter", EventArgs.Empty)
+        Raise(picture, "OnMouseLeave", EventArgs.Empty)
+        Raise(tile, "OnMouseLeave", EventArgs.Empty)
+        Dim border As BorderStyle = tile.BorderStyle
+        Raise(tile, "OnClick", EventArgs.Empty)
+        Return border
+    End Function
+
     Friend Sub PressKey(ByVal target As Control, ByVal key As Keys)
         Raise(target, "OnKeyDown", New KeyEventArgs(key))
     End Sub

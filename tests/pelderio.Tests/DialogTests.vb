@@ -57,18 +57,20 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub WordListIsCreatedWithTheDefaultsAndAnEditIsSaved()
+    Public Sub WordListIsCreatedWithTheDefaultsShownAndAnEditIsSaved()
         File.Delete(_wordListFile)
-        Dim shown As Integer = 0
+        Dim shown As Integer = 0, wordAndTagInk As Integer() = Nothing
         Answer(Of FrmWordReg)(Sub(f)
                                   Dim table = CType(f.DataGridView1.DataSource, DataTable)
                                   shown = table.Rows.Count
+                                  wordAndTagInk = {0, 1}.Select(Function(column) DarkPixels(f.DataGridView1, f.DataGridView1.GetCellDisplayRectangle(column, 1, False))).ToArray()
                                   table.Rows.Add("外壁塗装工事", "工事")
                                   f.btnOK.PerformClick()
                               End Sub)
         Call New WpWordList().RegWordList()
 
         Assert.Equal(13, shown)
+        Assert.All(wordAndTagInk, Sub(ink) Assert.True(ink > 0))
         Dim words As DataTable = New WpWordList().GetData()
         Assert.Equal(14, words.Rows.Count)
         Assert.Equal("工事", words.Select("Tango = '外壁塗装工事'").Single()("Tag1"))

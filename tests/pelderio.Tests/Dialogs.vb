@@ -58,6 +58,15 @@ Friend Module Dialogs
         Return border
     End Function
 
+    ''' <summary>Counts the dark pixels, such as text, that the control draws inside the area.</summary>
+    Friend Function DarkPixels(ByVal target As Control, ByVal area As Rectangle) As Integer
+        Using picture As New Bitmap(target.Width, target.Height)
+            target.DrawToBitmap(picture, New Rectangle(Point.Empty, target.Size))
+            Return (From x In Enumerable.Range(area.Left, area.Width), y In Enumerable.Range(area.Top, area.Height)
+                    Let c = picture.GetPixel(x, y) Where CInt(c.R) + c.G + c.B < 200).Count()
+        End Using
+    End Function
+
     Friend Sub PressKey(ByVal target As Control, ByVal key As Keys)
         Raise(target, "OnKeyDown", New KeyEventArgs(key))
     End Sub

@@ -205,7 +205,8 @@ Partial Public Class MainWindow
             End If
             Marshal.ReleaseComObject(xlApp32)
             xlApp32 = Nothing
-            System.GC.WaitForFullGCComplete()
+            System.GC.Collect()
+            System.GC.WaitForPendingFinalizers()
         End Try
     End Sub
 
@@ -234,34 +235,42 @@ Partial Public Class MainWindow
                 xlApp32 = Nothing
             Catch
             End Try
-            System.GC.WaitForFullGCComplete()
+            System.GC.Collect()
+            System.GC.WaitForPendingFinalizers()
         End Try
     End Sub
 
     Private Sub OpenUpdateDefine(ByVal filepath As String)
         ' This uses its own Excel instance from CreateObject, visible from the start, and quits it
-        ' after saving, unlike the other paths, which leave the shared instance open for the user.
+        ' at the end, unlike the other paths, which leave the shared instance open for the user.
         Dim xlApp32 As Object = CreateObject(Application._comElxAppName)
         Dim ui As ewfnc.WpUIControler = New ewfnc.WpUIControler
         Dim pablic As ewfnc.WpPablic = New ewfnc.WpPablic
         Dim openBook As Object = Nothing
         xlApp32.Visible = True
-        ' The backup is taken after the book is opened, from the path on disk, so it holds the
-        ' state before WpSheetDefine and Save.
-        openBook = xlApp32.Workbooks.Open(FileName:=filepath)
-        'ブックをバックアップに保存
-        Application.BackupBook(filepath)
-        System.Windows.Forms.Application.DoEvents()
-        ui.DeleteTempSheet(openBook)
-        '全画面をアクティベート
-        Application.ExcelProcessMoveForground()
+        Try
+            ' The backup is taken after the book is opened, from the path on disk, so it holds the
+            ' state before WpSheetDefine and Save.
+            openBook = xlApp32.Workbooks.Open(FileName:=filepath)
+            'ブックをバックアップに保存
+            Application.BackupBook(filepath)
+            System.Windows.Forms.Application.DoEvents()
+            ui.DeleteTempSheet(openBook)
+            '全画面をアクティベート
+            Application.ExcelProcessMoveForground()
 
-        'シートを設定する
-        pablic.WpSheetDefine(openBook.Sheets("工程表"))
-        '開いた工程表を保存
-        openBook.Save()
-        'アプリを閉じる
-        xlApp32.Quit()
+            'シートを設定する
+            pablic.WpSheetDefine(openBook.Sheets("工程表"))
+            '開いた工程表を保存
+            openBook.Save()
+        Finally
+            ' After a failure the book is closed unsaved, so the instance quits without asking.
+            SilentCloseBook(openBook)
+            'アプリを閉じる
+            xlApp32.Quit()
+            Marshal.ReleaseComObject(xlApp32)
+            xlApp32 = Nothing
+        End Try
     End Sub
 
     ''' <summary>

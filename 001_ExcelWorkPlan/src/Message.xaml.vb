@@ -27,7 +27,7 @@ Partial Public Class Message
         '件名
         Dim Subject As String = "ExcelWorkPlan Support"
         '本文
-        Dim Body As String = TxtMessage.Text
+        Dim Body As String = Uri.EscapeDataString(TxtMessage.Text)
         'メール作成のためにメールアプリを起動
         System.Diagnostics.Process.Start(String.Format(MailToStr, MailSuportAddress, Subject, Body))
     End Sub

@@ -21,7 +21,7 @@ Friend Class FrmMessage
         '件名
         Dim Subject As String = "ExcelWorkPlan Support"
         'メール作成のためにメールアプリを起動
-        System.Diagnostics.Process.Start(String.Format(MailToStr, MailSuportAddress, Subject, TxtMessage.Text))
+        System.Diagnostics.Process.Start(String.Format(MailToStr, MailSuportAddress, Subject, Uri.EscapeDataString(TxtMessage.Text)))
     End Sub
 
 End Class

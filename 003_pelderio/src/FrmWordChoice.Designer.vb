@@ -65,6 +65,7 @@ Partial Class FrmWordChoice
         Me.Controls.Add(Me.lstWords)
         Me.Controls.Add(Me.cmbTag)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "FrmWordChoice"

@@ -127,7 +127,7 @@ Class FrmWordChoice
 
     Private Sub FrmWordChoice_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
-        If e.KeyCode = Keys.Cancel Then
+        If e.KeyCode = Keys.Escape Then
             Hide()
         End If
 

@@ -133,7 +133,8 @@ Friend Class WpCommon
         xlsApp = book.Application
         xlsApps = xlsApp.Workbooks
         results = book.Close(SaveChanges:=saveChanges)
-        If Not results Then Return False
+        ' Excel's Close answers nothing; only an explicit False means the book stayed open.
+        If results IsNot Nothing AndAlso Not results Then Return False
 
 
         If xlsApps.Count = 0 Then
@@ -208,7 +209,7 @@ Friend Class WpCommon
     Friend Function SheetCopy(ByVal book As Object, ByVal srcSheetName As String, ByVal decSheetName As String, ByVal isExistSheetDelete As String, ByVal decSheetVisible As Boolean) As Boolean
 
         Dim sheet As Object
-        Dim hdic As Dictionary(Of String, Boolean)
+        Dim hdic As Dictionary(Of String, Object)
         Dim decsheet As Object
 
         For Each sheet In book.Sheets
@@ -222,7 +223,7 @@ Friend Class WpCommon
         Next
 
         'すべてのシートを表示する
-        hdic = New Dictionary(Of String, Boolean)
+        hdic = New Dictionary(Of String, Object)
         For Each sheet In book.Sheets
             hdic.Add(sheet.Name, sheet.Visible)
             sheet.Visible = True
@@ -398,8 +399,8 @@ Friend Class WpCommon
         shpHeight3 = shp.Top
         shpWidth1 = shp.Left
 
-        ' Koutei bars use the line weight as their height, and vertical network lines use it as
-        ' their width, so the thickness of a line counts as its area.
+        ' Koutei bars use the line weight as their height, and vertical network lines and arrows
+        ' use it as their width, so the thickness of a line counts as its area.
         Select Case Me.GetItemType(shp)
             Case WpDefine.WpKouteiObjectType.Koutei
                 shpWidth = shp.Width
@@ -408,7 +409,7 @@ Friend Class WpCommon
                 shpWidth = shp.Line.Weight
                 shpheight = shp.Height
             Case WpDefine.WpKouteiObjectType.NetworkArrow
-                shpWidth = shp.Line.BeginArrowheadWidth
+                shpWidth = shp.Line.Weight
                 shpheight = shp.Height
             Case Else
                 shpWidth = shp.Width

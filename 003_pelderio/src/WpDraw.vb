@@ -1181,12 +1181,13 @@ Friend Class WpDraw
         ' itself, so its oval and arrow go together.
         For Each Symbol In items
             If _wpCom.GetItemType(Symbol) = WpDefine.WpKouteiObjectType.Symbol Then
-                ' Symbols are tested by their right edge and top only, inclusive at both ends. A
-                ' left symbol centred on the range's left edge still counts, because its right
-                ' edge lies 4.4 inside.
-                symX = Symbol.Left + Symbol.Width
+                ' Symbols are tested by their horizontal centre, from the range's left edge up to
+                ' but not including its right edge, and by their top, inclusive at both ends. A
+                ' left symbol is centred on its cell's left edge; a right symbol's group, with its
+                ' arrow, is centred 3 points inside its cell's right edge.
+                symX = Symbol.Left + Symbol.Width / 2
                 Top = Symbol.Top
-                incX = (rangeLeft <= symX) And (symX <= rangeRight)
+                incX = (rangeLeft <= symX) And (symX < rangeRight)
                 incY = (rangeTop <= Top) And (Top <= rangeBottom)
                 If incX And incY Then workItems.Add(Symbol)
             End If

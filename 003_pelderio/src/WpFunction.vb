@@ -349,7 +349,7 @@ Friend Class WpFunction
                                               , weekArea(1, i).Row _
                                               , weekArea(1, i).Column _
                                               , _shtProp)
-                        weekArea(1, i).Font.Color = 0
+                        weekArea(1, i).Font.Color = 255
                     Else
                         AmikakeHolidayProc(sheet _
                                               , True _

@@ -777,9 +777,10 @@ Public Class WpPablic
 
         Try
             ' ShowDialog blocks until the form is closed, so the sheet is released only after
-            ' the form is done with it.
+            ' the form is done with it. A closed modal form is not disposed by itself.
             Dim frmsheetproperty As FrmSheetProperty = New FrmSheetProperty(sheet)
             frmsheetproperty.ShowDialog()
+            frmsheetproperty.Dispose()
         Catch ex As Exception
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)

@@ -470,7 +470,7 @@ Friend Class WpSheetProperties
 
             End Try
 
-            If ptr Is Nothing AndAlso Marshal.IsComObject(ptr) Then
+            If ptr IsNot Nothing AndAlso Marshal.IsComObject(ptr) Then
                 Marshal.ReleaseComObject(ptr)
                 ptr = Nothing
             End If
@@ -597,8 +597,9 @@ Friend Class WpSheetProperties
 
 
         ' Example: an area at row 5, column 3 with 2 rows and 4 columns on Sheet1 gives
-        ' "=Sheet1!R5C3:R6C6". The end row and column are inclusive.
-        Dim wS As String = String.Format("={0}!R{1}C{2}:R{3}C{4}", sheet.Name, sRowIdx, sColIdx, eRowIdx, eColIdx)
+        ' "='Sheet1'!R5C3:R6C6". The end row and column are inclusive. The sheet name is quoted,
+        ' with its apostrophes doubled, so a name with a space or hyphen stays one reference.
+        Dim wS As String = String.Format("='{0}'!R{1}C{2}:R{3}C{4}", Replace(sheet.Name, "'", "''"), sRowIdx, sColIdx, eRowIdx, eColIdx)
 
 
         Return wS

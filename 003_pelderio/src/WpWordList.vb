@@ -20,6 +20,7 @@ Imports System.Windows.Forms
         Dim frm As New FrmWordReg
         frm.ShowDialog()
         frm.Close()
+        frm.Dispose()
     End Sub
 
     ''' <summary>単語リストデータ取得</summary>
@@ -66,6 +67,7 @@ Imports System.Windows.Forms
         ' ChoiceWord is read before Close.
         Dim choiceStr = myform.ChoiceWord
         myform.Close()
+        myform.Dispose()
 
         Return choiceStr
     End Function

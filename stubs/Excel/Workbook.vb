@@ -68,10 +68,13 @@ Public Class Workbook
         Application.Workbooks.Remove(Me)
     End Sub
 
-    ''' <summary>The range of "=Sheet!R1C1:R2C2", "=Sheet!$A$1:$B$2" or an address on the given sheet.</summary>
+    ''' <summary>
+    ''' The range of "=Sheet!R1C1:R2C2", "='Sheet 2'!$A$1:$B$2" or an address on the given sheet. As in
+    ''' Excel, a sheet name with a space, hyphen or bracket must be quoted, an apostrophe doubled.
+    ''' </summary>
     Friend Function Reference(ByVal text As String, ByVal sheet As Worksheet) As Range
-        Dim m As Match = Regex.Match(text, "^=?(?:'?(?<s>[^!']+)'?!)?(?<a>.+)$")
-        If m.Groups("s").Success Then sheet = CType(Sheets(m.Groups("s").Value), Worksheet)
+        Dim m As Match = Regex.Match(text, "^=?(?:'(?<s>(?:[^']|'')+)'!|(?<s>[\w.]+)!)?(?<a>.+)$")
+        If m.Groups("s").Success Then sheet = CType(Sheets(m.Groups("s").Value.Replace("''", "'")), Worksheet)
         Dim rc As Match = Regex.Match(m.Groups("a").Value, "^R(\d+)C(\d+)(?::R(\d+)C(\d+))?$")
         If Not rc.Success Then Return sheet.Range(m.Groups("a").Value)
         Dim last As Integer = If(rc.Groups(3).Success, 3, 1)

@@ -38,8 +38,7 @@ Public Class SheetJobTests
         Assert.Equal(New String() {"工程表"}, CType(_book.Sheets, Object()).Select(Function(s) CStr(s.Name)))
         Assert.True(_book.Saved)
         Assert.Equal(0, _app.Workbooks.Count)
-        ' Excel's Close answers nothing, which CloseBook takes as not closed, so Excel is not quit.
-        Assert.False(_app.HasQuit)
+        Assert.True(_app.HasQuit)
 
         Dim other As Object = NewScheduleBook()
         Answer(Of Form)(Sub(f) Click(f, "OK"))
@@ -79,15 +78,16 @@ Public Class SheetJobTests
     Public Sub P04_EachDeleteTypeRemovesItsKindOfItemInsideTheRange()
         Done(_pablic.WpDraw(WpDrawType.WpKouteiLineSolid, Selected("F10:G10")))
         Done(_pablic.WpDraw(WpDrawType.WpLeftSymbol, Selected("F10:G10")))
+        Done(_pablic.WpDraw(WpDrawType.WpRightSymbol, Selected("F10:G10")))
         Done(_pablic.WpDraw(WpDrawType.WpNetworkVerticalSolid, Selected("F10:F12")))
         Done(_pablic.WpDraw(WpDrawType.WpKouteiLineSolid, Selected("K10")))
         Done(_pablic.WpDraw(WpDrawType.WpDeleteAll, Selected("K9:K11")))
-        Assert.Equal({"Koutei_", "Koutei_", "NtwkVr_", "NtwkVr_", "Symbol_"}, Kinds())
+        Assert.Equal({"Koutei_", "Koutei_", "NtwkVr_", "NtwkVr_", "Symbol_", "Symbol_"}, Kinds())
         Done(_pablic.WpDraw(WpDrawType.WpDeleteKouteiLine, Selected("F9:H13")))
-        Assert.Equal({"NtwkVr_", "NtwkVr_", "Symbol_"}, Kinds())
+        Assert.Equal({"NtwkVr_", "NtwkVr_", "Symbol_", "Symbol_"}, Kinds())
         Done(_pablic.WpDraw(WpDrawType.WpDeleteNetworkLine, Selected("F9:H13")))
-        Assert.Equal({"Symbol_"}, Kinds())
-        Done(_pablic.WpDraw(WpDrawType.WpDeleteSymbol, Selected("F9:H13")))
+        Assert.Equal({"Symbol_", "Symbol_"}, Kinds())
+        Done(_pablic.WpDraw(WpDrawType.WpDeleteSymbol, Selected("F10:G10")))
         Assert.Empty(Kinds())
     End Sub
 
@@ -194,6 +194,8 @@ Public Class SheetJobTests
 
     <Fact>
     Public Sub P15_RowsAreInsertedOrDeletedOnlyInsideTheDrawingArea()
+        ' A copy of the sheet, as Excel names it: the areas are registered again under this name.
+        _sheet.Name = "工程表 (2)"
         Dim refused As WpResultMessage() = {_pablic.WpRowInsert(Selected("F5:F6")), _pablic.WpRowDelete(Selected("F5:F6"))}
         Assert.All(refused, Sub(r) Assert.Equal(New Object() {True, Resources.Messages.INVALIDRANGE}, {r.IsError, r.Message}))
         Done(_pablic.WpDraw(WpDrawType.WpKouteiLineSolid, Selected("F11:G11")))

@@ -7,7 +7,7 @@ Imports System.IO
 Class Application
 
     ''' <summary>Excel の ProgId</summary>
-    Friend Const _comElxAppName As String = "Excel.Application"
+    Friend Const _comExcelAppName As String = "Excel.Application"
 
     ''' <summary>テンプレートのフォルダ（プログラムの隣）。テンプレート選択ダイアログはここから始まる。</summary>
     Friend Shared ReadOnly Property TempleteFolder As String
@@ -30,9 +30,9 @@ Class Application
     Friend Shared Function XlsApp(ByVal visible As Boolean) As Object
         Dim app As Object
         Try
-            app = GetObject(, _comElxAppName)
+            app = GetObject(, _comExcelAppName)
         Catch
-            app = CreateObject(_comElxAppName)
+            app = CreateObject(_comExcelAppName)
         End Try
         app.Visible = visible
         Return app

@@ -243,7 +243,7 @@ Partial Public Class MainWindow
     Private Sub OpenUpdateDefine(ByVal filepath As String)
         ' This uses its own Excel instance from CreateObject, visible from the start, and quits it
         ' at the end, unlike the other paths, which leave the shared instance open for the user.
-        Dim xlApp32 As Object = CreateObject(Application._comElxAppName)
+        Dim xlApp32 As Object = CreateObject(Application._comExcelAppName)
         Dim ui As ewfnc.WpUIControler = New ewfnc.WpUIControler
         Dim pablic As ewfnc.WpPablic = New ewfnc.WpPablic
         Dim openBook As Object = Nothing

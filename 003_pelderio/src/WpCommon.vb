@@ -332,7 +332,7 @@ Friend Class WpCommon
     ''' means half the shape or more.
     ''' </summary>
     Friend Function IsObjectIncRatio(ByVal rng As Object, ByVal shp As Object, ByVal hiritu As Double) As Boolean
-        Dim h As Double = Me.GetHowlongObjectInc(rng, shp)
+        Dim h As Double = Me.GetObjectIncRatio(rng, shp)
 
 
         Return (h >= hiritu)
@@ -372,109 +372,109 @@ Friend Class WpCommon
     ''' a range at Left 0, Width 100, Top 0, Height 20 and a shape at Left 50, Width 100, Top 5,
     ''' Height 10. The overlap is 50 by 10, which is 500 out of 1000, so the result is 0.5.
     ''' </summary>
-    Friend Function GetHowlongObjectInc(ByVal rng As Object, ByVal shp As Object) As Double
+    Friend Function GetObjectIncRatio(ByVal rng As Object, ByVal shp As Object) As Double
 
-        Dim heightMax As Boolean = False
-        Dim widthMax As Boolean = False
-        Dim height1 As Boolean = False
-        Dim height2 As Boolean = False
-        Dim width3 As Boolean = False
-        Dim width4 As Boolean = False
+        Dim spansHeight As Boolean = False
+        Dim spansWidth As Boolean = False
+        Dim topInside As Boolean = False
+        Dim bottomInside As Boolean = False
+        Dim rightInside As Boolean = False
+        Dim leftInside As Boolean = False
 
         Dim rangeHeight, rangeWidth As Double
-        Dim shpHeight1, shpHeight2, shpHeight3, shpHeight4 As Double
-        Dim shpWidth1, shpWidth2, shpWidth3, shpWidth4 As Double
-        Dim shpheight, shpWidth As Double
-        Dim a1, a2, a3, a4 As Double
+        Dim rangeTop, rangeBottom, shpTop, shpBottom As Double
+        Dim shpLeft, shpRight, rangeLeft, rangeRight As Double
+        Dim shpHeight, shpWidth As Double
+        Dim incWidth, incHeight, incArea, shpArea As Double
 
 
-        shpHeight1 = rng.Top
-        shpWidth3 = rng.Left
+        rangeTop = rng.Top
+        rangeLeft = rng.Left
         rangeWidth = rng.Width
         rangeHeight = rng.Height
-        shpHeight2 = shpHeight1 + rangeHeight
-        shpWidth4 = shpWidth3 + rangeWidth
+        rangeBottom = rangeTop + rangeHeight
+        rangeRight = rangeLeft + rangeWidth
 
 
-        shpHeight3 = shp.Top
-        shpWidth1 = shp.Left
+        shpTop = shp.Top
+        shpLeft = shp.Left
 
         ' Koutei bars use the line weight as their height, and vertical network lines and arrows
         ' use it as their width, so the thickness of a line counts as its area.
         Select Case Me.GetItemType(shp)
             Case WpDefine.WpKouteiObjectType.Koutei
                 shpWidth = shp.Width
-                shpheight = shp.Line.Weight
+                shpHeight = shp.Line.Weight
             Case WpDefine.WpKouteiObjectType.NetworkVertical
                 shpWidth = shp.Line.Weight
-                shpheight = shp.Height
+                shpHeight = shp.Height
             Case WpDefine.WpKouteiObjectType.NetworkArrow
                 shpWidth = shp.Line.Weight
-                shpheight = shp.Height
+                shpHeight = shp.Height
             Case Else
                 shpWidth = shp.Width
-                shpheight = shp.Height
+                shpHeight = shp.Height
         End Select
 
-        shpHeight4 = shpHeight3 + shpheight
-        shpWidth2 = shpWidth1 + shpWidth
+        shpBottom = shpTop + shpHeight
+        shpRight = shpLeft + shpWidth
 
 
-        If shpHeight1 <= shpHeight3 And shpHeight3 <= shpHeight2 Then
-            height1 = True
+        If rangeTop <= shpTop And shpTop <= rangeBottom Then
+            topInside = True
         End If
 
-        If shpHeight1 <= shpHeight4 And shpHeight4 <= shpHeight2 Then
-            height2 = True
+        If rangeTop <= shpBottom And shpBottom <= rangeBottom Then
+            bottomInside = True
         End If
 
-        If shpWidth3 <= shpWidth2 And shpWidth2 <= shpWidth4 Then
-            width3 = True
+        If rangeLeft <= shpRight And shpRight <= rangeRight Then
+            rightInside = True
         End If
 
-        If shpWidth3 <= shpWidth1 And shpWidth1 <= shpWidth4 Then
-            width4 = True
+        If rangeLeft <= shpLeft And shpLeft <= rangeRight Then
+            leftInside = True
         End If
 
-        If shpHeight3 < shpHeight1 And shpHeight2 < shpHeight4 Then heightMax = True
-        If shpWidth1 < shpWidth3 And shpWidth4 < shpWidth2 Then widthMax = True
+        If shpTop < rangeTop And rangeBottom < shpBottom Then spansHeight = True
+        If shpLeft < rangeLeft And rangeRight < shpRight Then spansWidth = True
 
         ' If no edge of the shape falls inside the range and the shape does not span it in both
         ' directions, there is no overlap.
-        If height1 = True Or height2 = True Or width3 = True Or width4 = True Then
+        If topInside = True Or bottomInside = True Or rightInside = True Or leftInside = True Then
 
-        ElseIf heightMax = True And widthMax = True Then
+        ElseIf spansHeight = True And spansWidth = True Then
 
         Else
             Return 0
 
         End If
 
-        If widthMax = True Then
-            a1 = rangeWidth
-        ElseIf width3 = True And width4 = True Then
-            a1 = shpWidth
-        ElseIf width3 = True Then
-            a1 = shpWidth2 - shpWidth3
-        ElseIf width4 = True Then
-            a1 = shpWidth4 - shpWidth1
+        If spansWidth = True Then
+            incWidth = rangeWidth
+        ElseIf rightInside = True And leftInside = True Then
+            incWidth = shpWidth
+        ElseIf rightInside = True Then
+            incWidth = shpRight - rangeLeft
+        ElseIf leftInside = True Then
+            incWidth = rangeRight - shpLeft
         End If
 
-        If heightMax = True Then
-            a2 = rangeHeight
-        ElseIf height1 = True And height2 = True Then
-            a2 = shpheight
-        ElseIf height1 = True Then
-            a2 = shpHeight2 - shpHeight3
-        ElseIf height2 = True Then
-            a2 = shpHeight4 - shpHeight1
+        If spansHeight = True Then
+            incHeight = rangeHeight
+        ElseIf topInside = True And bottomInside = True Then
+            incHeight = shpHeight
+        ElseIf topInside = True Then
+            incHeight = rangeBottom - shpTop
+        ElseIf bottomInside = True Then
+            incHeight = shpBottom - rangeTop
         End If
 
-        a3 = Math.Abs(a1 * a2)
-        a4 = Math.Abs(shpWidth * shpheight)
+        incArea = Math.Abs(incWidth * incHeight)
+        shpArea = Math.Abs(shpWidth * shpHeight)
 
 
-        Return a3 / a4
+        Return incArea / shpArea
 
 
     End Function

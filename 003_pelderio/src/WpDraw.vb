@@ -468,7 +468,7 @@ Friend Class WpDraw
     ''' <remarks></remarks>
     Friend Function DrawRangeNetworkVerticalSolid(ByVal rngSelection) As Object
 
-        Return DrawRangeNetworkVerticalDotProc(rngSelection, WpStyles.WpLineStyle.wpSolid)
+        Return DrawRangeNetworkVerticalProc(rngSelection, WpStyles.WpLineStyle.wpSolid)
 
     End Function
 
@@ -478,7 +478,7 @@ Friend Class WpDraw
     ''' <remarks></remarks>
     Friend Function DrawRangeNetworkVerticalDot(ByVal rngSelection) As Object
 
-        Return DrawRangeNetworkVerticalDotProc(rngSelection, WpStyles.WpLineStyle.wpDotto)
+        Return DrawRangeNetworkVerticalProc(rngSelection, WpStyles.WpLineStyle.wpDotto)
 
     End Function
 
@@ -487,9 +487,9 @@ Friend Class WpDraw
     ''' <param name="linestyle">線の種類</param>
     ''' <returns>ネットワーク線</returns>
     ''' <remarks></remarks>
-    Private Function DrawRangeNetworkVerticalDotProc(ByVal rngSelection As Object, ByVal linestyle As WpStyles.WpLineStyle) As Object
+    Private Function DrawRangeNetworkVerticalProc(ByVal rngSelection As Object, ByVal linestyle As WpStyles.WpLineStyle) As Object
         Dim cell
-        Dim symbols() As Object
+        Dim lines() As Object
         Dim upperBound As Integer
         Dim i As Integer
         Const NetworkVerticalCol As Integer = 1
@@ -501,13 +501,13 @@ Friend Class WpDraw
         ' row's line. For a one-row range the loop never runs, and the function returns an
         ' undimensioned array, that is Nothing.
         For j As Integer = 2 To upperBound
-            ReDim Preserve symbols(i)
+            ReDim Preserve lines(i)
             cell = rngSelection(j, NetworkVerticalCol)
-            symbols(i) = DrawCellNetworkVertical(cell, linestyle)
+            lines(i) = DrawCellNetworkVertical(cell, linestyle)
             i = i + 1
         Next
 
-        DrawRangeNetworkVerticalDotProc = symbols
+        DrawRangeNetworkVerticalProc = lines
 
     End Function
 
@@ -522,7 +522,7 @@ Friend Class WpDraw
 
         Try
             ' The arrow goes in column 1 of the first row, the same column where
-            ' DrawRangeNetworkVerticalDotProc draws its verticals.
+            ' DrawRangeNetworkVerticalProc draws its verticals.
             symbols(0) = DrawCellNetworkUpArrow(rngSelection(1, NetworkArrowCol))
             DrawRangeNetworkUpArrow = symbols
         Finally
@@ -1284,7 +1284,7 @@ Friend Class WpDraw
     ''' <remarks></remarks>
     Friend Sub DeleteRangeAll(ByVal rngSelection)
         Dim Shapes As Collection
-        Dim items
+        Dim item
         Dim KouteiLines, NetworkLines, Symbols As Collection
 
         ' The shapes are fetched once and all three lists are built before anything is deleted.
@@ -1299,24 +1299,24 @@ Friend Class WpDraw
             NetworkLines = GetDeleteRangeNetworkLineItems(rngSelection, Shapes)
             Symbols = GetDeleteRangeSymbolItems(rngSelection, Shapes)
 
-            For Each items In KouteiLines
-                items.Delete()
-                If items IsNot Nothing AndAlso Marshal.IsComObject(items) Then Marshal.ReleaseComObject(items)
-                items = Nothing
+            For Each item In KouteiLines
+                item.Delete()
+                If item IsNot Nothing AndAlso Marshal.IsComObject(item) Then Marshal.ReleaseComObject(item)
+                item = Nothing
             Next
-            For Each items In NetworkLines
-                items.Delete()
-                If items IsNot Nothing AndAlso Marshal.IsComObject(items) Then Marshal.ReleaseComObject(items)
-                items = Nothing
+            For Each item In NetworkLines
+                item.Delete()
+                If item IsNot Nothing AndAlso Marshal.IsComObject(item) Then Marshal.ReleaseComObject(item)
+                item = Nothing
             Next
-            For Each items In Symbols
-                items.Delete()
-                If items IsNot Nothing AndAlso Marshal.IsComObject(items) Then Marshal.ReleaseComObject(items)
-                items = Nothing
+            For Each item In Symbols
+                item.Delete()
+                If item IsNot Nothing AndAlso Marshal.IsComObject(item) Then Marshal.ReleaseComObject(item)
+                item = Nothing
             Next
 
         Finally
-            items = Nothing
+            item = Nothing
             KouteiLines = Nothing
             NetworkLines = Nothing
             Symbols = Nothing

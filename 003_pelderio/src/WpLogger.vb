@@ -62,8 +62,8 @@ Public Class WpLogger
                                           TraceEventType.Error)
             '強制ファイルフラッシュ（必須）
             My.Application.Log.DefaultFileLogWriter.Flush()
-        Catch exSuv As Exception
-            Dim msgS As String = String.Format("例外ログの書き込みに失敗。{0} {1}", exSuv.Message, exSuv.StackTrace)
+        Catch exSub As Exception
+            Dim msgS As String = String.Format("例外ログの書き込みに失敗。{0} {1}", exSub.Message, exSub.StackTrace)
             msgS &= vbCrLf
             msgS &= vbCrLf
             msgS &= String.Format("ログに出力しようとした例外 {0}", msg)

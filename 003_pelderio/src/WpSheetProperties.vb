@@ -480,7 +480,7 @@ Friend Class WpSheetProperties
     ''' <summary>
     ''' Removes every InboxforDay name first, so a later read cannot pick up an older width.
     ''' </summary>
-    Friend Sub SetInboxforDay(ByVal sheet As Object, ByVal arg0 As Double)
+    Friend Sub SetInboxforDay(ByVal sheet As Object, ByVal width As Double)
         Dim address As String
         Dim ptr As Object = Nothing
         Dim wArr() As String = Nothing
@@ -516,8 +516,8 @@ Friend Class WpSheetProperties
         ' The old prefixed names are gone by now, so only this one name holds the width.
         ' C65000 is only something for the name to refer to; the value lives in the name text
         ' that GetInboxforDay parses back.
-        sheet.Names.Add(Name:="InboxforDay" & arg0, RefersToR1C1:=sheet.Range("C65000"))
-        InboxforDay = arg0
+        sheet.Names.Add(Name:="InboxforDay" & width, RefersToR1C1:=sheet.Range("C65000"))
+        InboxforDay = width
     End Sub
 
     Friend Function GetPrintArea(ByVal sheet As Object) As Object
@@ -545,8 +545,8 @@ Friend Class WpSheetProperties
     ''' <summary>再取得し参照を再取得する</summary>
     Friend Sub ResetSheetPropertyes(ByVal sheet As Object)
         ' These names are added to the parent's Names, while the Set methods add them to the
-        ' sheet's Names. Each address carries the sheet name through SetAreaIdx.
-        Dim cSh As Object = sheet.Parent
+        ' sheet's Names. Each address carries the sheet name through GetAreaR1C1.
+        Dim book As Object = sheet.Parent
         'Reset!
         Dim dispDayRng As Object = GetDispDayArea(sheet)
         Dim dispMonthRng As Object = GetDispMonthArea(sheet)
@@ -558,14 +558,14 @@ Friend Class WpSheetProperties
         Dim mainDrawAreaRng As Object = GetMainDrawArea(sheet)
 
         Dim adr As String = sheet.Name
-        cSh.Names.Add(Name:="DispDayArea", RefersToR1C1:=SetAreaIdx(sheet, dispDayRng))
-        cSh.Names.Add(Name:="DispMonthArea", RefersToR1C1:=SetAreaIdx(sheet, dispMonthRng))
-        cSh.Names.Add(Name:="DispWeekArea", RefersToR1C1:=SetAreaIdx(sheet, dispWeekRng))
-        cSh.Names.Add(Name:="DispCreateDate", RefersToR1C1:=SetAreaIdx(sheet, dispCreateDeteRng))
-        cSh.Names.Add(Name:="DispStartDate", RefersToR1C1:=SetAreaIdx(sheet, dispStartDateRng))
-        cSh.Names.Add(Name:="DispFinishDate", RefersToR1C1:=SetAreaIdx(sheet, dispFinishDateRng))
-        cSh.Names.Add(Name:="DetailArea", RefersToR1C1:=SetAreaIdx(sheet, detailAreaRng))
-        cSh.Names.Add(Name:="MainDrawArea", RefersToR1C1:=SetAreaIdx(sheet, mainDrawAreaRng))
+        book.Names.Add(Name:="DispDayArea", RefersToR1C1:=GetAreaR1C1(sheet, dispDayRng))
+        book.Names.Add(Name:="DispMonthArea", RefersToR1C1:=GetAreaR1C1(sheet, dispMonthRng))
+        book.Names.Add(Name:="DispWeekArea", RefersToR1C1:=GetAreaR1C1(sheet, dispWeekRng))
+        book.Names.Add(Name:="DispCreateDate", RefersToR1C1:=GetAreaR1C1(sheet, dispCreateDeteRng))
+        book.Names.Add(Name:="DispStartDate", RefersToR1C1:=GetAreaR1C1(sheet, dispStartDateRng))
+        book.Names.Add(Name:="DispFinishDate", RefersToR1C1:=GetAreaR1C1(sheet, dispFinishDateRng))
+        book.Names.Add(Name:="DetailArea", RefersToR1C1:=GetAreaR1C1(sheet, detailAreaRng))
+        book.Names.Add(Name:="MainDrawArea", RefersToR1C1:=GetAreaR1C1(sheet, mainDrawAreaRng))
         If Marshal.IsComObject(dispDayRng) Then Marshal.ReleaseComObject(dispDayRng)
         If Marshal.IsComObject(dispMonthRng) Then Marshal.ReleaseComObject(dispMonthRng)
         If Marshal.IsComObject(dispWeekRng) Then Marshal.ReleaseComObject(dispWeekRng)
@@ -582,14 +582,14 @@ Friend Class WpSheetProperties
         dispFinishDateRng = Nothing
         detailAreaRng = Nothing
         mainDrawAreaRng = Nothing
-        If Marshal.IsComObject(cSh) Then Marshal.ReleaseComObject(cSh)
-        cSh = Nothing
+        If Marshal.IsComObject(book) Then Marshal.ReleaseComObject(book)
+        book = Nothing
     End Sub
 
     ''' <summary>
-    ''' Only reads the area, despite the name: it builds an R1C1 address for Names.Add.
+    ''' Builds the R1C1 reference of the area, sheet name included, for Names.Add.
     ''' </summary>
-    Private Function SetAreaIdx(ByVal sheet As Object, ByVal area As Object) As String
+    Private Function GetAreaR1C1(ByVal sheet As Object, ByVal area As Object) As String
         Dim sRowIdx As Integer = area.Row
         Dim sColIdx As Integer = area.Column
         Dim eRowIdx As Integer = sRowIdx + area.Rows.Count - 1

@@ -3,7 +3,7 @@ Imports Microsoft.Office.Core
 <System.Runtime.InteropServices.ComVisibleAttribute(False)> _
 Public Class WpUIControler
 
-    Dim _com As New WpCommon
+    Dim _wpCom As New WpCommon
     Dim _wpLog As New WpLogger
 
     ''' <summary>
@@ -31,7 +31,7 @@ Public Class WpUIControler
     Public Sub SheetInitialize(ByVal sheet)
         Try
             ' The sheet is unprotected for the changes below and protected again at the end.
-            _com.SheetUnProtect(sheet)
+            _wpCom.SheetUnProtect(sheet)
 
             Dim wnd = sheet.Application.ActiveWindow
             wnd.DisplayGridlines = False
@@ -40,11 +40,11 @@ Public Class WpUIControler
             wnd = Nothing
 
             Dim book = sheet.Parent
-            _com.DeleteTempSheet(book)
+            _wpCom.DeleteTempSheet(book)
             If Runtime.InteropServices.Marshal.IsComObject(book) Then Runtime.InteropServices.Marshal.ReleaseComObject(book)
             book = Nothing
 
-            _com.SheetProtect(sheet)
+            _wpCom.SheetProtect(sheet)
 
         Catch ex As Exception
             _wpLog.ExceptionLogWrite(ex)
@@ -56,7 +56,7 @@ Public Class WpUIControler
 
     Public Sub DeleteTempSheet(ByVal book)
         Try
-            _com.DeleteTempSheet(book)
+            _wpCom.DeleteTempSheet(book)
         Catch ex As Exception
             _wpLog.ExceptionLogWrite(ex)
             Throw

@@ -85,21 +85,21 @@ Public Class SheetRuleTests
         Dim com As New WpCommon()
         Dim a1a2 As Object = _sheet.Range("A1:A2")
         Dim half As Object = _sheet.Shapes.AddShape(1, 24, 5, 48, 10)
-        Assert.Equal(0.5, com.GetHowlongObjectInc(a1a2, half))
+        Assert.Equal(0.5, com.GetObjectIncRatio(a1a2, half))
         Assert.True(com.IsObjectIncRatio(a1a2, half, 0.5))
         Assert.False(com.IsObjectIncRatio(a1a2, half, 0.51))
 
         Dim line As Object = _sheet.Shapes.AddConnector(1, 0, 10, 96, 10)
         line.AlternativeText = "Koutei_"
         line.Line.Weight = 1.5
-        Assert.Equal(0.5, com.GetHowlongObjectInc(a1a2, line))
+        Assert.Equal(0.5, com.GetObjectIncRatio(a1a2, line))
         Dim vertical As Object = _sheet.Shapes.AddConnector(1, 24, 0, 24, 60)
         vertical.AlternativeText = "NtwkVr_"
         vertical.Line.Weight = 1.5
-        Assert.Equal(0.5, com.GetHowlongObjectInc(a1a2, vertical))
+        Assert.Equal(0.5, com.GetObjectIncRatio(a1a2, vertical))
 
-        Assert.Equal(0.0, com.GetHowlongObjectInc(a1a2, _sheet.Shapes.AddShape(1, 200, 0, 10, 10)))
-        Assert.Equal(48.0 * 15 / (200 * 100), com.GetHowlongObjectInc(_sheet.Range("B2"), _sheet.Shapes.AddShape(1, 0, 0, 200, 100)), 6)
+        Assert.Equal(0.0, com.GetObjectIncRatio(a1a2, _sheet.Shapes.AddShape(1, 200, 0, 10, 10)))
+        Assert.Equal(48.0 * 15 / (200 * 100), com.GetObjectIncRatio(_sheet.Range("B2"), _sheet.Shapes.AddShape(1, 0, 0, 200, 100)), 6)
     End Sub
 
     <Fact>

@@ -130,7 +130,6 @@ Friend Class WpDraw
     ''' <returns>記号</returns>
     ''' <remarks></remarks>
     Friend Function DrawRangeLeftSymbol(ByVal rngSelection) As Object
-        Dim cell
         Dim symbols(0) As Object
 
         Try
@@ -139,7 +138,6 @@ Friend Class WpDraw
             symbols(0) = DrawCellLeftSymbol(rngSelection(rngSelection.Rows.Count, 1))
             DrawRangeLeftSymbol = symbols
         Finally
-            cell = Nothing
             symbols = Nothing
         End Try
 
@@ -150,7 +148,6 @@ Friend Class WpDraw
     ''' <returns>記号</returns>
     ''' <remarks></remarks>
     Friend Function DrawRangeRightSymbol(ByVal rngSelection) As Object
-        Dim cell
         Dim symbols(0) As Object
 
         Try
@@ -159,7 +156,6 @@ Friend Class WpDraw
             symbols(0) = DrawCellRightSymbol(rngSelection(rngSelection.Rows.Count, rngSelection.Columns.Count))
             DrawRangeRightSymbol = symbols
         Finally
-            cell = Nothing
             symbols = Nothing
         End Try
 
@@ -193,16 +189,12 @@ Friend Class WpDraw
     Private Function DrawRangeNetworkRightTopProc(ByVal rngSelection As Object, ByVal linetype As WpStyles.WpLineStyle) As Object
         Dim cell
         Dim lines() As Object
-        Dim startcol As Long
-        Dim startrow As Long
         Dim upperBoundCol As Integer
         Dim upperBoundRow As Integer
         Dim i As Integer
         Dim j As Long
 
         Try
-            startcol = rngSelection.Rows(1)(1).Column
-            startrow = rngSelection.Columns(1)(1).Row
             upperBoundCol = rngSelection.Columns.Count
             upperBoundRow = rngSelection.Rows.Count
 
@@ -271,16 +263,12 @@ Friend Class WpDraw
     Private Function DrawRangeNetworkLeftTopProc(ByVal rngSelection As Object, ByVal linetype As WpStyles.WpLineStyle) As Object
         Dim cell
         Dim lines() As Object
-        Dim startcol As Long
-        Dim startrow As Long
         Dim upperBoundCol As Integer
         Dim upperBoundRow As Integer
         Dim i As Integer
         Dim j As Long
 
         Try
-            startcol = rngSelection.Rows(1)(1).Column
-            startrow = rngSelection.Columns(1)(1).Row
             upperBoundCol = rngSelection.Columns.Count
             upperBoundRow = rngSelection.Rows.Count
 
@@ -347,16 +335,12 @@ Friend Class WpDraw
     Private Function DrawRangeNetworkRightBottomProc(ByVal rngSelection As Object, ByVal linetype As WpStyles.WpLineStyle) As Object
         Dim cell
         Dim lines() As Object
-        Dim startcol As Long
-        Dim startrow As Long
         Dim upperBoundCol As Integer
         Dim upperBoundRow As Integer
         Dim i As Integer
         Dim j As Long
 
         Try
-            startcol = rngSelection.Rows(1)(1).Column
-            startrow = rngSelection.Columns(1)(1).Row
             upperBoundCol = rngSelection.Columns.Count
             upperBoundRow = rngSelection.Rows.Count
 
@@ -420,16 +404,12 @@ Friend Class WpDraw
     Private Function DrawRangeNetworkLeftBottomProc(ByVal rngSelection As Object, ByVal linetype As WpStyles.WpLineStyle) As Object
         Dim cell
         Dim lines() As Object
-        Dim startcol As Long
-        Dim startrow As Long
         Dim upperBoundCol As Integer
         Dim upperBoundRow As Integer
         Dim i As Integer
         Dim j As Long
 
         Try
-            startcol = rngSelection.Rows(1)(1).Column
-            startrow = rngSelection.Columns(1)(1).Row
             upperBoundCol = rngSelection.Columns.Count
             upperBoundRow = rngSelection.Rows.Count
 
@@ -516,7 +496,6 @@ Friend Class WpDraw
     ''' <returns>矢印</returns>
     ''' <remarks></remarks>
     Friend Function DrawRangeNetworkUpArrow(ByVal rngSelection) As Object
-        Dim cell
         Dim symbols(0) As Object
         Const NetworkArrowCol As Integer = 1
 
@@ -526,7 +505,6 @@ Friend Class WpDraw
             symbols(0) = DrawCellNetworkUpArrow(rngSelection(1, NetworkArrowCol))
             DrawRangeNetworkUpArrow = symbols
         Finally
-            cell = Nothing
             symbols = Nothing
         End Try
     End Function
@@ -536,7 +514,6 @@ Friend Class WpDraw
     ''' <returns>矢印</returns>
     ''' <remarks></remarks>
     Friend Function DrawRangeNetworkDownArrow(ByVal rngSelection) As Object
-        Dim cell
         Dim symbols(0) As Object
         Const NetworkArrowCol As Integer = 1
 
@@ -545,7 +522,6 @@ Friend Class WpDraw
             symbols(0) = DrawCellNetworkDownArrow(rngSelection(rngSelection.Rows.Count, NetworkArrowCol))
             DrawRangeNetworkDownArrow = symbols
         Finally
-            cell = Nothing
             symbols = Nothing
         End Try
     End Function
@@ -1021,13 +997,12 @@ Friend Class WpDraw
     ''' <remarks></remarks>
     Private Function GetNetworkArrowZahyou(ByVal cell As Object, _
                            ByVal updown As WpStyles.WpUpDown) As WpLineZahyouVo
-        Dim top, left, width, height As Double
+        Dim top, left, height As Double
         Dim lineZahyou As New WpLineZahyouVo
 
         Try
             top = cell.Top
             left = cell.Left
-            width = cell.Width
             height = cell.Height
 
             ' The up arrow starts on the line of the row above and ends 10 points lower. Its
@@ -1056,14 +1031,13 @@ Friend Class WpDraw
     ''' <returns>座標情報</returns>
     ''' <remarks></remarks>
     Private Function GetNetworkVerticalLineZahyou(ByVal cell) As WpLineZahyouVo
-        Dim top, left, width, height As Double
+        Dim top, left, height As Double
         Dim lineZahyou As WpLineZahyouVo
 
         Try
             top = cell.Top
             left = cell.Left
             height = cell.Height
-            width = cell.Width
 
             lineZahyou = New WpLineZahyouVo
             ' NetworkLineRightOver is added to every network x position: corner end, vertical and

@@ -608,8 +608,7 @@ Friend Class WpFunction
                 Catch exNative As Exception
                     ' Any insert failure is rethrown with the file path, keeping the original as
                     ' inner exception.
-                    Dim ex As New Exception(String.Format("画像ファイルの挿入エラー[{0}]", filePath), exNative)
-                    Throw ex
+                    Throw New Exception(String.Format("画像ファイルの挿入エラー[{0}]", filePath), exNative)
                 End Try
             End If
 

@@ -89,9 +89,6 @@ Friend Class WpItemCopy
             Return
         End If
 
-        Dim iPasteRowStart As Integer = rngSelection.Row()
-        Dim iPasteColStart As Integer = rngSelection.Column()
-
         Dim bFindFromBook = False
 
         ' The source is matched by workbook name only.

@@ -13,7 +13,7 @@ Public Class WpLogger
                 With .DefaultFileLogWriter
                     .Location = Microsoft.VisualBasic.Logging.LogFileLocation.Custom
                     .CustomLocation = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "excelworkplan")
-                    .BaseFileName = String.Format("excelworkplanlog{0}", "")
+                    .BaseFileName = "excelworkplanlog"
                 End With
             End With
         Catch ex As Exception

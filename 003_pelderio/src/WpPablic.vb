@@ -123,9 +123,7 @@ Public Class WpPablic
         If Not _wpCom.IsSheet(sheet) Then
             Return New WpResultMessage(True, Resources.Messages.NoSheet)
         End If
-        ' The Boolean is held as a Double. Writing it back turns any nonzero value into True,
-        ' so the caller's setting comes back either way.
-        Dim screeenupdating As Double = sheet.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = sheet.Application.ScreenUpdating
         ' This is set before the Try. The Finally restores the saved value whether or not Undo
         ' fails.
         sheet.Application.ScreenUpdating = False
@@ -135,7 +133,7 @@ Public Class WpPablic
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
         Finally
-            sheet.Application.ScreenUpdating = screeenupdating
+            sheet.Application.ScreenUpdating = screenUpdating
             Call _wpCom.ReleaseComObjectRosary(sheet)
             sheet = Nothing
         End Try
@@ -154,7 +152,7 @@ Public Class WpPablic
             Return New WpResultMessage(True, Resources.Messages.NoRange)
         End If
 
-        Dim screeenupdating As Double = rngSelection.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = rngSelection.Application.ScreenUpdating
         Dim zoom As Double = rngSelection.Application.ActiveWindow.Zoom
 
         Try
@@ -224,7 +222,7 @@ Public Class WpPablic
             If zoom <> 100 Then
                 rngSelection.Application.ActiveWindow.Zoom = zoom
             End If
-            rngSelection.Application.ScreenUpdating = screeenupdating
+            rngSelection.Application.ScreenUpdating = screenUpdating
             ' The sheet is always protected again on exit, even if it was unprotected when the
             ' call began or the draw failed.
             Call _wpCom.SheetProtect(rngSelection.Parent)
@@ -311,7 +309,7 @@ Public Class WpPablic
         If Not _wpCom.IsSheet(sheet) Then
             Return New WpResultMessage(True, Resources.Messages.NoSheet)
         End If
-        Dim screeenupdating As Double = sheet.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = sheet.Application.ScreenUpdating
         Try
             sheet.Application.ScreenUpdating = False
             ' The snapshot is saved before the date input runs, so undo returns the sheet to
@@ -322,7 +320,7 @@ Public Class WpPablic
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
         Finally
-            sheet.Application.ScreenUpdating = screeenupdating
+            sheet.Application.ScreenUpdating = screenUpdating
             Call _wpCom.ReleaseComObjectRosary(sheet)
             sheet = Nothing
         End Try
@@ -366,7 +364,7 @@ Public Class WpPablic
         If Not _wpCom.IsRange(rngSelection) Then
             Return New WpResultMessage(True, Resources.Messages.NoRange)
         End If
-        Dim screeenupdating As Double = rngSelection.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = rngSelection.Application.ScreenUpdating
         Try
             rngSelection.Application.ScreenUpdating = False
             ' The snapshot is of the parent sheet, not just the selected range.
@@ -376,7 +374,7 @@ Public Class WpPablic
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
         Finally
-            rngSelection.Application.ScreenUpdating = screeenupdating
+            rngSelection.Application.ScreenUpdating = screenUpdating
             Call _wpCom.ReleaseComObjectRosary(rngSelection)
             rngSelection = Nothing
         End Try
@@ -394,7 +392,7 @@ Public Class WpPablic
         If Not _wpCom.IsSheet(sheet) Then
             Return New WpResultMessage(True, Resources.Messages.NoSheet)
         End If
-        Dim screeenupdating As Double = sheet.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = sheet.Application.ScreenUpdating
         Try
             sheet.Application.ScreenUpdating = False
             Call _wpUndo.UndoSave(sheet)
@@ -403,7 +401,7 @@ Public Class WpPablic
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
         Finally
-            sheet.Application.ScreenUpdating = screeenupdating
+            sheet.Application.ScreenUpdating = screenUpdating
             Call _wpCom.ReleaseComObjectRosary(sheet)
             sheet = Nothing
         End Try
@@ -446,7 +444,7 @@ Public Class WpPablic
         If Not _wpCom.IsSheet(sheet) Then
             Return New WpResultMessage(True, Resources.Messages.NoSheet)
         End If
-        Dim screeenupdating As Double = sheet.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = sheet.Application.ScreenUpdating
         Try
             sheet.Application.ScreenUpdating = False
             ' This call neither saves undo data nor unprotects the sheet.
@@ -455,7 +453,7 @@ Public Class WpPablic
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
         Finally
-            sheet.Application.ScreenUpdating = screeenupdating
+            sheet.Application.ScreenUpdating = screenUpdating
             Call _wpCom.ReleaseComObjectRosary(sheet)
             sheet = Nothing
         End Try
@@ -520,7 +518,7 @@ Public Class WpPablic
             Return New WpResultMessage(True, Resources.Messages.NoRange)
         End If
 
-        Dim screeenupdating As Double = rngSelection.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = rngSelection.Application.ScreenUpdating
         Dim zoom As Double = rngSelection.Application.ActiveWindow.Zoom
 
         ' Copy takes no undo snapshot, but it still unprotects the sheet and protects it again
@@ -543,7 +541,7 @@ Public Class WpPablic
             If zoom <> 100 Then
                 rngSelection.Application.ActiveWindow.Zoom = zoom
             End If
-            rngSelection.Application.ScreenUpdating = screeenupdating
+            rngSelection.Application.ScreenUpdating = screenUpdating
             Call _wpCom.SheetProtect(rngSelection.Parent)
             Call _wpCom.ReleaseComObjectRosary(rngSelection)
             rngSelection = Nothing
@@ -562,7 +560,7 @@ Public Class WpPablic
             Return New WpResultMessage(True, Resources.Messages.NoRange)
         End If
 
-        Dim screeenupdating As Double = rngSelection.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = rngSelection.Application.ScreenUpdating
         Dim zoom As Double = rngSelection.Application.ActiveWindow.Zoom
 
         Try
@@ -587,7 +585,7 @@ Public Class WpPablic
             If zoom <> 100 Then
                 rngSelection.Application.ActiveWindow.Zoom = zoom
             End If
-            rngSelection.Application.ScreenUpdating = screeenupdating
+            rngSelection.Application.ScreenUpdating = screenUpdating
             Call _wpCom.SheetProtect(rngSelection.Parent)
             Call _wpCom.ReleaseComObjectRosary(rngSelection)
             rngSelection = Nothing
@@ -611,7 +609,7 @@ Public Class WpPablic
         If Not _wpCom.IsSheet(sheet) Then
             Return New WpResultMessage(True, Resources.Messages.NoSheet)
         End If
-        Dim screeenupdating As Double = sheet.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = sheet.Application.ScreenUpdating
         Try
             sheet.Application.ScreenUpdating = False
             ' Only sheet gets the undo snapshot and the unprotect. shapeSheet is only
@@ -623,7 +621,7 @@ Public Class WpPablic
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
         Finally
-            sheet.Application.ScreenUpdating = screeenupdating
+            sheet.Application.ScreenUpdating = screenUpdating
             Call _wpCom.SheetProtect(sheet)
             Call _wpCom.ReleaseComObjectRosary(shapeSheet)
             Call _wpCom.ReleaseComObjectRosary(sheet)
@@ -646,7 +644,7 @@ Public Class WpPablic
 
         ' Zoom is saved but never forced to 100 in this method. The Finally still writes the
         ' saved value back whenever it is not 100.
-        Dim screeenupdating As Double = rngSelection.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = rngSelection.Application.ScreenUpdating
         Dim zoom As Double = rngSelection.Application.ActiveWindow.Zoom
 
         Try
@@ -665,7 +663,7 @@ Public Class WpPablic
             If zoom <> 100 Then
                 rngSelection.Application.ActiveWindow.Zoom = zoom
             End If
-            rngSelection.Application.ScreenUpdating = screeenupdating
+            rngSelection.Application.ScreenUpdating = screenUpdating
             Call _wpCom.SheetProtect(rngSelection.Parent)
             Call _wpCom.ReleaseComObjectRosary(rngSelection)
             rngSelection = Nothing
@@ -684,7 +682,7 @@ Public Class WpPablic
             Return New WpResultMessage(True, Resources.Messages.NoRange)
         End If
 
-        Dim screeenupdating As Double = rngSelection.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = rngSelection.Application.ScreenUpdating
         Dim zoom As Double = rngSelection.Application.ActiveWindow.Zoom
 
         Try
@@ -702,7 +700,7 @@ Public Class WpPablic
             If zoom <> 100 Then
                 rngSelection.Application.ActiveWindow.Zoom = zoom
             End If
-            rngSelection.Application.ScreenUpdating = screeenupdating
+            rngSelection.Application.ScreenUpdating = screenUpdating
             Call _wpCom.SheetProtect(rngSelection.Parent)
             Call _wpCom.ReleaseComObjectRosary(rngSelection)
             rngSelection = Nothing
@@ -801,7 +799,7 @@ Public Class WpPablic
         If Not _wpCom.IsSheet(sheet) Then
             Return New WpResultMessage(True, Resources.Messages.NoSheet)
         End If
-        Dim screeenupdating As Double = sheet.Application.ScreenUpdating
+        Dim screenUpdating As Boolean = sheet.Application.ScreenUpdating
         Try
             sheet.Application.ScreenUpdating = False
 
@@ -812,7 +810,7 @@ Public Class WpPablic
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
         Finally
-            sheet.Application.ScreenUpdating = screeenupdating
+            sheet.Application.ScreenUpdating = screenUpdating
             Call _wpCom.SheetProtect(sheet)
             Call _wpCom.ReleaseComObjectRosary(sheet)
             sheet = Nothing

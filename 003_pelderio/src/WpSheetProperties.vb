@@ -557,7 +557,6 @@ Friend Class WpSheetProperties
         Dim detailAreaRng As Object = GetDetailArea(sheet)
         Dim mainDrawAreaRng As Object = GetMainDrawArea(sheet)
 
-        Dim adr As String = sheet.Name
         book.Names.Add(Name:="DispDayArea", RefersToR1C1:=GetAreaR1C1(sheet, dispDayRng))
         book.Names.Add(Name:="DispMonthArea", RefersToR1C1:=GetAreaR1C1(sheet, dispMonthRng))
         book.Names.Add(Name:="DispWeekArea", RefersToR1C1:=GetAreaR1C1(sheet, dispWeekRng))
@@ -599,9 +598,6 @@ Friend Class WpSheetProperties
         ' Example: an area at row 5, column 3 with 2 rows and 4 columns on Sheet1 gives
         ' "='Sheet1'!R5C3:R6C6". The end row and column are inclusive. The sheet name is quoted,
         ' with its apostrophes doubled, so a name with a space or hyphen stays one reference.
-        Dim wS As String = String.Format("='{0}'!R{1}C{2}:R{3}C{4}", Replace(sheet.Name, "'", "''"), sRowIdx, sColIdx, eRowIdx, eColIdx)
-
-
-        Return wS
+        Return String.Format("='{0}'!R{1}C{2}:R{3}C{4}", Replace(sheet.Name, "'", "''"), sRowIdx, sColIdx, eRowIdx, eColIdx)
     End Function
 End Class

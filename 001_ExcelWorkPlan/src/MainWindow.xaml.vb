@@ -144,13 +144,13 @@ Partial Public Class MainWindow
             ' The sheet copy must come before the template is closed, and it goes in front of the
             ' new book's first sheet so the book never runs out of sheets while the others are
             ' deleted; Excel will not delete a workbook's last sheet.
-            tmpTemplete.Worksheets("工程表").Copy(Before:=newbook.Sheets(1))
+            tmpTemplete.Worksheets(ewfnc.WpGlobalDefine.KOUTEIHYOU_SHEET_NAME).Copy(Before:=newbook.Sheets(1))
             '作成したテンプレートを閉じる
             SilentCloseBook(tmpTemplete)
             '新規ブックからシートを削除
             xlApp32.DisplayAlerts = False
             For Each sheet In newbook.Worksheets
-                If sheet.Name.Equals("工程表") Then
+                If sheet.Name.Equals(ewfnc.WpGlobalDefine.KOUTEIHYOU_SHEET_NAME) Then
                     newSheet = sheet
                 Else
                     sheet.Delete()
@@ -220,7 +220,7 @@ Partial Public Class MainWindow
             Application.BackupBook(filepath)
             System.Windows.Forms.Application.DoEvents()
             'シート初期化
-            ui.SheetInitialize(openBook.Sheets("工程表"))
+            ui.SheetInitialize(openBook.Sheets(ewfnc.WpGlobalDefine.KOUTEIHYOU_SHEET_NAME))
             Application.ExcelProcessMoveForground()
         Finally
             ' Release failures are swallowed so they cannot hide an exception raised in the Try
@@ -260,7 +260,7 @@ Partial Public Class MainWindow
             Application.ExcelProcessMoveForground()
 
             'シートを設定する
-            pablic.WpSheetDefine(openBook.Sheets("工程表"))
+            pablic.WpSheetDefine(openBook.Sheets(ewfnc.WpGlobalDefine.KOUTEIHYOU_SHEET_NAME))
             '開いた工程表を保存
             openBook.Save()
         Finally

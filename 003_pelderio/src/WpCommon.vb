@@ -55,16 +55,16 @@ Friend Class WpCommon
 
         ' Only the first 7 characters of AlternativeText decide the type. Text that matches no
         ' prefix gives UnKnown.
-        Select Case Left(objShape.AlternativeText, 7)
-            Case "Koutei_"
+        Select Case Left(objShape.AlternativeText, WpDefine.SHAPE_NAME_HEAD_LENGTH)
+            Case WpDefine.SHAPE_NAME_HEAD_KOUTEI
                 Return WpDefine.WpKouteiObjectType.Koutei
-            Case "Symbol_"
+            Case WpDefine.SHAPE_NAME_HEAD_SYMBOL
                 Return WpDefine.WpKouteiObjectType.Symbol
-            Case "Netwrk_"
+            Case WpDefine.SHAPE_NAME_HEAD_NETWRK_CORNER
                 Return WpDefine.WpKouteiObjectType.NetworkCorner
-            Case "NtwkVr_"
+            Case WpDefine.SHAPE_NAME_HEAD_NETWRK_VERTICAL
                 Return WpDefine.WpKouteiObjectType.NetworkVertical
-            Case "NtwkAr_"
+            Case WpDefine.SHAPE_NAME_HEAD_NETWRK_ARROW
                 Return WpDefine.WpKouteiObjectType.NetworkArrow
         End Select
 
@@ -118,7 +118,7 @@ Friend Class WpCommon
     Friend Function IsHolidayCell(ByVal cell As Object) As Boolean
 
         ' Both the pattern colour and the pattern must match.
-        Return cell.Interior.PatternColor = 8421631 And cell.Interior.Pattern = WpStyles.XlDirection.xlUp
+        Return cell.Interior.PatternColor = WpDefine.HolidayCelBackColor And cell.Interior.Pattern = WpDefine.HolidayCelBackPattern
 
     End Function
 
@@ -155,7 +155,7 @@ Friend Class WpCommon
 
     Friend Sub SheetProtect(ByVal sh As Object)
 
-        sh.Protect(Password:="SHEET_PASSWORD_PLACEHOLDER", DrawingObjects:=True, Contents:=False, Scenarios:=True)
+        sh.Protect(Password:=WpDefine.SHEETPASSWORD, DrawingObjects:=True, Contents:=False, Scenarios:=True)
 
     End Sub
 
@@ -167,7 +167,7 @@ Friend Class WpCommon
         Dim results As Boolean = False
 
         Try
-            sh.Unprotect("SHEET_PASSWORD_PLACEHOLDER")
+            sh.Unprotect(WpDefine.SHEETPASSWORD)
             results = True
         Catch
         End Try
@@ -294,7 +294,7 @@ Friend Class WpCommon
         Dim ar As New ArrayList
 
         For Each sheet In book.Sheets
-            If sheet.Name.Equals("工程表") Then
+            If sheet.Name.Equals(WpGlobalDefine.KOUTEIHYOU_SHEET_NAME) Then
                 boolDeleteExit = True
             Else
                 ar.Add(sheet)
@@ -486,7 +486,7 @@ Friend Class WpCommon
 
         ' Only worksheets are searched, and the last sheet named 工程表 is the one used.
         For Each tsht In book.Worksheets
-            If tsht.Name.Equals("工程表") Then
+            If tsht.Name.Equals(WpGlobalDefine.KOUTEIHYOU_SHEET_NAME) Then
                 sht = tsht
                 flgGetSheet = True
             End If

@@ -546,7 +546,7 @@ Friend Class WpDraw
                                                                 EndX:=lineinfo.EndX, EndY:=lineinfo.EndY)
             ' These AlternativeText prefixes (Koutei_, Symbol_, Netwrk_, NtwkVr_, NtwkAr_) are the
             ' only markers this class puts on its shapes to tell their kinds apart.
-            line.AlternativeText = "Koutei_"
+            line.AlternativeText = WpDefine.SHAPE_NAME_HEAD_KOUTEI
             With line.Line
                 .Visible = MsoTriState.msoTrue
                 .Weight = KouteiLineWeight
@@ -585,7 +585,7 @@ Friend Class WpDraw
 
             shape = cell.Parent.Shapes.AddShape(Microsoft.Office.Core.MsoAutoShapeType.msoShapeOval, _
                                                 shapeinfo.Left, shapeinfo.Top, shapeinfo.Width, shapeinfo.Height)
-            shape.AlternativeText = "Symbol_"
+            shape.AlternativeText = WpDefine.SHAPE_NAME_HEAD_SYMBOL
             With shape
                 .ShapeStyle = Microsoft.Office.Core.MsoShapeStyleIndex.msoShapeStylePreset1
                 .ThreeD.Visible = Microsoft.Office.Core.MsoTriState.msoFalse
@@ -624,7 +624,7 @@ Friend Class WpDraw
             shape = cell.Parent.Shapes.AddShape(Microsoft.Office.Core.MsoAutoShapeType.msoShapeOval, _
                                                 shapeinfo.Left, shapeinfo.Top, shapeinfo.Width, shapeinfo.Height)
 
-            shape.AlternativeText = "Symbol_"
+            shape.AlternativeText = WpDefine.SHAPE_NAME_HEAD_SYMBOL
             With shape
                 .ShapeStyle = Microsoft.Office.Core.MsoShapeStyleIndex.msoShapeStylePreset1
                 .ThreeD.Visible = Microsoft.Office.Core.MsoTriState.msoFalse
@@ -642,7 +642,7 @@ Friend Class WpDraw
             ' stealth head sits on the End point, so it points into the oval.
             symbol = cell.Parent.Shapes.AddConnector(Microsoft.Office.Core.MsoConnectorType.msoConnectorStraight, _
                                                     startX - 6, centerY, startX, centerY)
-            symbol.AlternativeText = "Symbol_"
+            symbol.AlternativeText = WpDefine.SHAPE_NAME_HEAD_SYMBOL
             With symbol.Line
                 .Visible = MsoTriState.msoTrue
                 .Weight = 1
@@ -660,7 +660,7 @@ Friend Class WpDraw
             shapearray(1) = symbol.Name
             group = cell.Parent.Shapes.Range(shapearray).Group
             group.Placement = WpStyles.XlPlacement.xlMove
-            group.AlternativeText = "Symbol_"
+            group.AlternativeText = WpDefine.SHAPE_NAME_HEAD_SYMBOL
 
             DrawCellRightSymbol = group
         Finally
@@ -830,7 +830,7 @@ Friend Class WpDraw
             End With
             corner.ZOrder(Microsoft.Office.Core.MsoZOrderCmd.msoSendToBack)
             corner.Placement = WpStyles.XlPlacement.xlMove
-            corner.AlternativeText = "Netwrk_"
+            corner.AlternativeText = WpDefine.SHAPE_NAME_HEAD_NETWRK_CORNER
             DrawCellNetworkCorner = corner
         Finally
             corner = Nothing
@@ -852,7 +852,7 @@ Friend Class WpDraw
             line = cell.Parent.Shapes.AddConnector([Type]:=Microsoft.Office.Core.MsoConnectorType.msoConnectorStraight, _
                                                                 BeginX:=lineinfo.BeginX, BeginY:=lineinfo.BeginY, _
                                                                 EndX:=lineinfo.EndX, EndY:=lineinfo.EndY)
-            line.AlternativeText = "NtwkVr_"
+            line.AlternativeText = WpDefine.SHAPE_NAME_HEAD_NETWRK_VERTICAL
             With line.Line
                 .Visible = MsoTriState.msoTrue
                 .Weight = KouteiLineWeight
@@ -898,7 +898,7 @@ Friend Class WpDraw
             arrow = cell.Parent.Shapes.AddConnector([Type]:=Microsoft.Office.Core.MsoConnectorType.msoConnectorStraight, _
                                                                 BeginX:=lineinfo.BeginX, BeginY:=lineinfo.BeginY, _
                                                                 EndX:=lineinfo.EndX, EndY:=lineinfo.EndY)
-            arrow.AlternativeText = "NtwkAr_"
+            arrow.AlternativeText = WpDefine.SHAPE_NAME_HEAD_NETWRK_ARROW
             With arrow.Line
                 .EndArrowheadStyle = Microsoft.Office.Core.MsoArrowheadStyle.msoArrowheadNone
                 .BeginArrowheadStyle = Microsoft.Office.Core.MsoArrowheadStyle.msoArrowheadStealth

@@ -135,11 +135,11 @@ Friend Class WpFunction
                , sheet.Cells(shtProp.DetailAreaRowEndIdx _
                    , colIdx))
         If doErase = True Then
-            rng.Interior.Pattern = CType(0, WpStyles.XlDirection)
+            rng.Interior.Pattern = WpDefine.HolidayCelBackPatternNone
         Else
             ' 斜線の網掛け
-            rng.Interior.Pattern = WpStyles.XlDirection.xlUp
-            rng.Interior.PatternColor = 8421631
+            rng.Interior.Pattern = WpDefine.HolidayCelBackPattern
+            rng.Interior.PatternColor = WpDefine.HolidayCelBackColor
         End If
     End Sub
 
@@ -196,12 +196,12 @@ Friend Class WpFunction
         If isDelete = True Then
             ' Only thin continuous lines (xlContinuous, xlHairline) are removed, so other borders
             ' on the same edge stay.
-            If border.LineStyle = 1 And border.Weight = 1 Then
-                border.LineStyle = -4142
+            If border.LineStyle = WpDefine.RowSeparator And border.Weight = WpDefine.RowSeparatorBorderWeight Then
+                border.LineStyle = WpDefine.RowSeparatorNone
             End If
         Else
-            border.LineStyle = 1
-            border.Weight = 1
+            border.LineStyle = WpDefine.RowSeparator
+            border.Weight = WpDefine.RowSeparatorBorderWeight
         End If
     End Sub
 
@@ -252,13 +252,13 @@ Friend Class WpFunction
             Dim edDtRng = _shtProp.GetDispFinishDateArea(sheet)
 
             ' 作成日
-            crDtRng(1, 1) = String.Format("{0}{1}", "作成日 ", Replace(dates(1), "/", "."))
+            crDtRng(1, 1) = String.Format("{0}{1}", WpDefine.SAKUSEI_DATE_TITLE_PRE, Replace(dates(1), "/", "."))
 
             ' 着工日
-            stDtRng(1, 1) = String.Format("{0}{1}", "着工日 ", Replace(dates(2), "/", "."))
+            stDtRng(1, 1) = String.Format("{0}{1}", WpDefine.TYAKKOU_DATE_TITLE_PRE, Replace(dates(2), "/", "."))
 
             ' 竣工日
-            edDtRng(1, 1) = String.Format("{0}{1}", "竣工日 ", Replace(dates(3), "/", "."))
+            edDtRng(1, 1) = String.Format("{0}{1}", WpDefine.SYUNKOU_DATE_TITLE_PRE, Replace(dates(3), "/", "."))
 
             '日付更新
             If Not _wpCom.DeleteMoji(prevStDt).Equals(_wpCom.DeleteMoji(dates(2))) Then
@@ -312,7 +312,7 @@ Friend Class WpFunction
                                           , weekArea(1, i).Column _
                                           , _shtProp)
                 End If
-                weekArea(1, i).Font.Color = 255
+                weekArea(1, i).Font.Color = WpDefine.HOLIDAY_FONT_COLOR
             Else
                 If _shtProp.InboxforDay <= 1 Then
                     AmikakeHolidayProc(sheet _
@@ -321,7 +321,7 @@ Friend Class WpFunction
                                           , weekArea(1, i).Column _
                                           , _shtProp)
                 End If
-                weekArea(1, i).Font.Color = 0
+                weekArea(1, i).Font.Color = WpDefine.DEFAULT_FONT_COLOR
             End If
 
             ' A zero or negative cells-per-day value stops after the first column. Otherwise the
@@ -349,14 +349,14 @@ Friend Class WpFunction
                                               , weekArea(1, i).Row _
                                               , weekArea(1, i).Column _
                                               , _shtProp)
-                        weekArea(1, i).Font.Color = 255
+                        weekArea(1, i).Font.Color = WpDefine.HOLIDAY_FONT_COLOR
                     Else
                         AmikakeHolidayProc(sheet _
                                               , True _
                                               , weekArea(1, i).Row _
                                               , weekArea(1, i).Column _
                                               , _shtProp)
-                        weekArea(1, i).Font.Color = 0
+                        weekArea(1, i).Font.Color = WpDefine.DEFAULT_FONT_COLOR
                     End If
                 End While
                 ' Truncated so the date moves by whole days only. With 0.4 the sum stops at 1.2

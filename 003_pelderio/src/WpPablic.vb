@@ -473,7 +473,7 @@ Public Class WpPablic
         Try
             ' The font name is matched as a string, so the full-width letters must stay
             ' exactly as written.
-            Call _wpFunc.ChangeSheetFontFamily(sheet, "ＭＳ 明朝")
+            Call _wpFunc.ChangeSheetFontFamily(sheet, WpDefine.FONT_FAMILY_MINTYO)
         Catch ex As Exception
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)
@@ -496,7 +496,7 @@ Public Class WpPablic
         End If
         Try
             ' Same rule as the Mincho call: the full-width font name must match exactly.
-            Call _wpFunc.ChangeSheetFontFamily(sheet, "ＭＳ ゴシック")
+            Call _wpFunc.ChangeSheetFontFamily(sheet, WpDefine.FONT_FAMILY_GOTHIC)
         Catch ex As Exception
             Call _wpLog.ExceptionLogWrite(ex)
             Return New WpResultMessage(True, ex.Message)

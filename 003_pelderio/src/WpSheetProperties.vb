@@ -94,7 +94,7 @@ Friend Class WpSheetProperties
         'フォーマットかどうかはDispDayAreaの値で判断する
 
         '日付範囲の取得
-        w = sheet.Range("DispDayArea")
+        w = sheet.Range(WpDefine.SheetRangeName_DispDayArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 ' Error handling is switched back on first, because under Resume Next the
@@ -109,7 +109,7 @@ Friend Class WpSheetProperties
         End If
 
         '月範囲取得
-        w = sheet.Range("DispMonthArea")
+        w = sheet.Range(WpDefine.SheetRangeName_DispMonthArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 On Error GoTo 0
@@ -123,7 +123,7 @@ Friend Class WpSheetProperties
 
 
         '週範囲取得
-        w = sheet.Range("DispWeekArea")
+        w = sheet.Range(WpDefine.SheetRangeName_DispWeekArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 On Error GoTo 0
@@ -136,7 +136,7 @@ Friend Class WpSheetProperties
         End If
 
         '作成日取得
-        w = sheet.Range("DispCreateDate")
+        w = sheet.Range(WpDefine.SheetRangeName_DispCreateDateArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 On Error GoTo 0
@@ -149,7 +149,7 @@ Friend Class WpSheetProperties
         End If
 
         '着工日取得
-        w = sheet.Range("DispStartDate")
+        w = sheet.Range(WpDefine.SheetRangeName_DispStartDateArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 On Error GoTo 0
@@ -162,7 +162,7 @@ Friend Class WpSheetProperties
         End If
 
         '完工日取得
-        w = sheet.Range("DispFinishDate")
+        w = sheet.Range(WpDefine.SheetRangeName_DispFinishDateArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 On Error GoTo 0
@@ -176,7 +176,7 @@ Friend Class WpSheetProperties
 
 
         '一覧範囲取得
-        w = sheet.Range("DetailArea")
+        w = sheet.Range(WpDefine.SheetRangeName_DetailArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 On Error GoTo 0
@@ -189,7 +189,7 @@ Friend Class WpSheetProperties
         End If
 
         'グラフ範囲取得
-        w = sheet.Range("MainDrawArea")
+        w = sheet.Range(WpDefine.SheetRangeName_MainDrawArea)
         If w Is Nothing Then
             If ErrResume = False Then
                 On Error GoTo 0
@@ -233,7 +233,7 @@ Friend Class WpSheetProperties
     ''' </summary>
     Friend Sub SetDispDayArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="DispDayArea", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_DispDayArea, RefersToR1C1:=rng)
         DumpDispDayArea(rng)
     End Sub
 
@@ -258,7 +258,7 @@ Friend Class WpSheetProperties
 
     Friend Sub SetDispMonthArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="DispMonthArea", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_DispMonthArea, RefersToR1C1:=rng)
         DumpDispMonthArea(rng)
     End Sub
 
@@ -283,7 +283,7 @@ Friend Class WpSheetProperties
 
     Friend Sub SetDispWeekArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="DispWeekArea", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_DispWeekArea, RefersToR1C1:=rng)
         DumpDispWeekArea(rng)
     End Sub
 
@@ -308,7 +308,7 @@ Friend Class WpSheetProperties
 
     Friend Sub SetDispCreateDateArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="DispCreateDate", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_DispCreateDateArea, RefersToR1C1:=rng)
         DumpDispCreateDateArea(rng)
     End Sub
 
@@ -319,7 +319,7 @@ Friend Class WpSheetProperties
         DispCreateDateAreaColIdx = rng.Column
         ' The displayed Text is used, not the Value, so the result follows the cell's number
         ' format.
-        DispCreateDate = ConvDate(rng.Text, "作成日 ")
+        DispCreateDate = ConvDate(rng.Text, WpDefine.SAKUSEI_DATE_TITLE_PRE)
     End Sub
 
     Friend Function GetDispStartDateArea(ByVal sheet As Object) As Object
@@ -334,7 +334,7 @@ Friend Class WpSheetProperties
 
     Friend Sub SetDispStartDateArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="DispStartDate", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_DispStartDateArea, RefersToR1C1:=rng)
         DumpDispStartDateArea(rng)
     End Sub
 
@@ -343,7 +343,7 @@ Friend Class WpSheetProperties
         DispStartDateAreaRowIdx = rng.Row
         '開始列番号
         DispStartDateAreaColIdx = rng.Column
-        DispStartDate = ConvDate(rng.Text, "着工日 ")
+        DispStartDate = ConvDate(rng.Text, WpDefine.TYAKKOU_DATE_TITLE_PRE)
     End Sub
 
     Friend Function GetDispFinishDateArea(ByVal sheet As Object) As Object
@@ -358,7 +358,7 @@ Friend Class WpSheetProperties
 
     Friend Sub SetDispFinishDateArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="DispFinishDate", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_DispFinishDateArea, RefersToR1C1:=rng)
         DumpDispFinishDateArea(rng)
     End Sub
 
@@ -376,7 +376,7 @@ Friend Class WpSheetProperties
             If String.IsNullOrEmpty(rng.text) Then
                 DispFinishDate = ""
             Else
-                DispFinishDate = ConvDate(rng.Text, "竣工日 ")
+                DispFinishDate = ConvDate(rng.Text, WpDefine.SYUNKOU_DATE_TITLE_PRE)
             End If
         End If
 
@@ -398,7 +398,7 @@ Friend Class WpSheetProperties
 
     Friend Sub SetDetailArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="DetailArea", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_DetailArea, RefersToR1C1:=rng)
         DumpDetailArea(rng)
     End Sub
 
@@ -425,7 +425,7 @@ Friend Class WpSheetProperties
 
     Friend Sub SetMainDrawArea(ByVal sheet As Object, ByVal address As String)
         Dim rng As Object = sheet.Range(address)
-        sheet.Names.Add(Name:="MainDrawArea", RefersToR1C1:=rng)
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_MainDrawArea, RefersToR1C1:=rng)
         DumpMainDrawArea(rng)
     End Sub
 
@@ -463,8 +463,8 @@ Friend Class WpSheetProperties
                     address = ptr.Name
                 End If
 
-                If "InboxforDay".Equals(Left(address, Len("InboxforDay"))) Then
-                    GetInboxforDay = CDbl(Mid(address, Len("InboxforDay") + 1, Len(address) - Len("InboxforDay")))
+                If WpDefine.SheetRangeName_InboxforDay_Pre.Equals(Left(address, Len(WpDefine.SheetRangeName_InboxforDay_Pre))) Then
+                    GetInboxforDay = CDbl(Mid(address, Len(WpDefine.SheetRangeName_InboxforDay_Pre) + 1, Len(address) - Len(WpDefine.SheetRangeName_InboxforDay_Pre)))
                 End If
             Catch
 
@@ -495,7 +495,7 @@ Friend Class WpSheetProperties
                 Else
                     address = ptr.Name
                 End If
-                If "InboxforDay".Equals(Left(address, Len("InboxforDay"))) Then
+                If WpDefine.SheetRangeName_InboxforDay_Pre.Equals(Left(address, Len(WpDefine.SheetRangeName_InboxforDay_Pre))) Then
                     col.Add(ptr.Name)
                 End If
                 If Marshal.IsComObject(ptr) Then Marshal.ReleaseComObject(ptr)
@@ -516,13 +516,13 @@ Friend Class WpSheetProperties
         ' The old prefixed names are gone by now, so only this one name holds the width.
         ' C65000 is only something for the name to refer to; the value lives in the name text
         ' that GetInboxforDay parses back.
-        sheet.Names.Add(Name:="InboxforDay" & width, RefersToR1C1:=sheet.Range("C65000"))
+        sheet.Names.Add(Name:=WpDefine.SheetRangeName_InboxforDay_Pre & width, RefersToR1C1:=sheet.Range("C65000"))
         InboxforDay = width
     End Sub
 
     Friend Function GetPrintArea(ByVal sheet As Object) As Object
         ' Returns the Name object, not a Range. This fails if no print area is set.
-        Return sheet.Names("Print_Area")
+        Return sheet.Names(WpDefine.SheetRangeName_PrintArea)
     End Function
 
     Friend Sub SetPrintArea(ByVal sheet As Object, ByVal address As String)
@@ -557,14 +557,14 @@ Friend Class WpSheetProperties
         Dim detailAreaRng As Object = GetDetailArea(sheet)
         Dim mainDrawAreaRng As Object = GetMainDrawArea(sheet)
 
-        book.Names.Add(Name:="DispDayArea", RefersToR1C1:=GetAreaR1C1(sheet, dispDayRng))
-        book.Names.Add(Name:="DispMonthArea", RefersToR1C1:=GetAreaR1C1(sheet, dispMonthRng))
-        book.Names.Add(Name:="DispWeekArea", RefersToR1C1:=GetAreaR1C1(sheet, dispWeekRng))
-        book.Names.Add(Name:="DispCreateDate", RefersToR1C1:=GetAreaR1C1(sheet, dispCreateDeteRng))
-        book.Names.Add(Name:="DispStartDate", RefersToR1C1:=GetAreaR1C1(sheet, dispStartDateRng))
-        book.Names.Add(Name:="DispFinishDate", RefersToR1C1:=GetAreaR1C1(sheet, dispFinishDateRng))
-        book.Names.Add(Name:="DetailArea", RefersToR1C1:=GetAreaR1C1(sheet, detailAreaRng))
-        book.Names.Add(Name:="MainDrawArea", RefersToR1C1:=GetAreaR1C1(sheet, mainDrawAreaRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_DispDayArea, RefersToR1C1:=GetAreaR1C1(sheet, dispDayRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_DispMonthArea, RefersToR1C1:=GetAreaR1C1(sheet, dispMonthRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_DispWeekArea, RefersToR1C1:=GetAreaR1C1(sheet, dispWeekRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_DispCreateDateArea, RefersToR1C1:=GetAreaR1C1(sheet, dispCreateDeteRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_DispStartDateArea, RefersToR1C1:=GetAreaR1C1(sheet, dispStartDateRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_DispFinishDateArea, RefersToR1C1:=GetAreaR1C1(sheet, dispFinishDateRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_DetailArea, RefersToR1C1:=GetAreaR1C1(sheet, detailAreaRng))
+        book.Names.Add(Name:=WpDefine.SheetRangeName_MainDrawArea, RefersToR1C1:=GetAreaR1C1(sheet, mainDrawAreaRng))
         If Marshal.IsComObject(dispDayRng) Then Marshal.ReleaseComObject(dispDayRng)
         If Marshal.IsComObject(dispMonthRng) Then Marshal.ReleaseComObject(dispMonthRng)
         If Marshal.IsComObject(dispWeekRng) Then Marshal.ReleaseComObject(dispWeekRng)

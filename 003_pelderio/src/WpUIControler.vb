@@ -93,45 +93,45 @@ Public Class WpUIControler
             .Caption = "工程線" & ChrW(12288) & "Ctrl+K"
             ' The right-click action runs a separate macro from the Ctrl+K key, which runs
             ' ChoiseKouteiItem.
-            .OnAction = "ChoiseKouteiItem_RightClick"
+            .OnAction = WpDefine.Act_ChoiseKouteiItem_RightClick
         End With
 
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=2, Temporary:=True)
         With cb
             .Caption = "ネットワーク線" & ChrW(12288) & "Ctrl+N"
-            .OnAction = "ChoiseNetworkItem_RightClick"
+            .OnAction = WpDefine.Act_ChoiseNetworkItem_RightClick
         End With
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=3, Temporary:=True)
         With cb
             .Caption = "工程線消去" & ChrW(12288) & "Ctrl+D"
-            .OnAction = "DeleteKouteiLine"
+            .OnAction = WpDefine.Act_DeleteKouteiLine
             .BeginGroup = True
         End With
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=4, Temporary:=True)
         With cb
             .Caption = "ネットワーク線消去" & ChrW(12288) & "Ctrl+R"
-            .OnAction = "DeleteNetworkLine"
+            .OnAction = WpDefine.Act_DeleteNetworkLine
         End With
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=5, Temporary:=True)
         With cb
             .Caption = "シンボル消去" & ChrW(12288) & "Ctrl+F"
-            .OnAction = "DeleteSymbol"
+            .OnAction = WpDefine.Act_DeleteSymbol
         End With
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=6, Temporary:=True)
         With cb
             .Caption = "工程線＆シンボル消去" & ChrW(12288) & "Ctrl+G"
-            .OnAction = "DeleteKouteiObjectAll"
+            .OnAction = WpDefine.Act_DeleteKouteiObjectAll
         End With
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=7, Temporary:=True)
         With cb
             .Caption = "行挿入" & ChrW(12288) & "Ctrl+I"
-            .OnAction = "RowInsert"
+            .OnAction = WpDefine.Act_RowInsert
             .BeginGroup = True
         End With
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=8, Temporary:=True)
         With cb
             .Caption = "行削除" & ChrW(12288) & "Ctrl+Y"
-            .OnAction = "RowDelete"
+            .OnAction = WpDefine.Act_RowDelete
         End With
 
         Dim cbItem
@@ -142,11 +142,11 @@ Public Class WpUIControler
             .BeginGroup = True
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "網掛け"
-            cbItem.OnAction = "AmikakeHoliday"
+            cbItem.OnAction = WpDefine.Act_AmikakeHoliday
 
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "網掛け消去"
-            cbItem.OnAction = "AmikakeHolidayDelete"
+            cbItem.OnAction = WpDefine.Act_AmikakeHolidayDelete
         End With
 
         cb = xlsApp.CommandBars("Cell").Controls.Add(Type:=MsoControlType.msoControlPopup, Before:=10, Temporary:=True)
@@ -154,45 +154,45 @@ Public Class WpUIControler
             .Caption = "行罫線 (&s) "
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "２行毎に引く"
-            cbItem.OnAction = "WriteRowSepLine2"
+            cbItem.OnAction = WpDefine.Act_WriteRowSepLine2
 
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "３行毎に引く"
-            cbItem.OnAction = "WriteRowSepLine3"
+            cbItem.OnAction = WpDefine.Act_WriteRowSepLine3
 
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "４行毎に引く"
-            cbItem.OnAction = "WriteRowSepLine4"
+            cbItem.OnAction = WpDefine.Act_WriteRowSepLine4
 
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "６行毎に引く"
-            cbItem.OnAction = "WriteRowSepLine6"
+            cbItem.OnAction = WpDefine.Act_WriteRowSepLine6
 
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "全ての行罫線を消去"
-            cbItem.OnAction = "DeleteRowSepAll"
+            cbItem.OnAction = WpDefine.Act_DeleteRowSepAll
 
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "選択セルの下部に罫線を引く"
-            cbItem.OnAction = "WriteRowSepSelection"
+            cbItem.OnAction = WpDefine.Act_WriteRowSepSelection
 
             cbItem = .Controls.Add(Temporary:=True)
             cbItem.Caption = "選択セルの下部の罫線を消去"
-            cbItem.OnAction = "DeleteRowSepSelection"
+            cbItem.OnAction = WpDefine.Act_DeleteRowSepSelection
         End With
 
 
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=11, Temporary:=True)
         With cb
             .Caption = "書式を除いてコピー" & ChrW(12288) & "Ctrl+Shift+C"
-            .OnAction = "ItemCopy"
+            .OnAction = WpDefine.Act_ItemCopy
             .BeginGroup = True
         End With
 
         cb = xlsApp.CommandBars("Cell").Controls.Add(Before:=12, Temporary:=True)
         With cb
             .Caption = "書式を除いて貼り付け" & ChrW(12288) & "Ctrl+Shift+V"
-            .OnAction = "ItemPaste"
+            .OnAction = WpDefine.Act_ItemPaste
         End With
     End Sub
 
@@ -202,31 +202,31 @@ Public Class WpUIControler
     Public Sub SetActionKey(ByVal xlsApp)
         ' In OnKey, ^ means Ctrl and + means Shift. These bindings replace Excel's own Ctrl
         ' shortcuts while they are in effect.
-        xlsApp.OnKey("^k", "ChoiseKouteiItem")
-        xlsApp.OnKey("^n", "ChoiseNetworkItem")
+        xlsApp.OnKey("^k", WpDefine.Act_ChoiseKouteiItem)
+        xlsApp.OnKey("^n", WpDefine.Act_ChoiseNetworkItem)
 
         ' These keys have no menu entry.
-        xlsApp.OnKey("^l", "WriteKouteiLineSolidDot")
-        xlsApp.OnKey("^j", "WriteKouteiLineSolid")
-        xlsApp.OnKey("^t", "WriteKouteiLineDot")
-        xlsApp.OnKey("^h", "WriteSymbolLeft")
-        xlsApp.OnKey("^o", "WriteSymbolRight")
+        xlsApp.OnKey("^l", WpDefine.Act_WriteKouteiLineSolidDot)
+        xlsApp.OnKey("^j", WpDefine.Act_WriteKouteiLineSolid)
+        xlsApp.OnKey("^t", WpDefine.Act_WriteKouteiLineDot)
+        xlsApp.OnKey("^h", WpDefine.Act_WriteSymbolLeft)
+        xlsApp.OnKey("^o", WpDefine.Act_WriteSymbolRight)
 
-        xlsApp.OnKey("^d", "DeleteKouteiLine")
-        xlsApp.OnKey("^r", "DeleteNetworkLine")
-        xlsApp.OnKey("^f", "DeleteSymbol")
-        xlsApp.OnKey("^g", "DeleteKouteiObjectAll")
+        xlsApp.OnKey("^d", WpDefine.Act_DeleteKouteiLine)
+        xlsApp.OnKey("^r", WpDefine.Act_DeleteNetworkLine)
+        xlsApp.OnKey("^f", WpDefine.Act_DeleteSymbol)
+        xlsApp.OnKey("^g", WpDefine.Act_DeleteKouteiObjectAll)
 
-        xlsApp.OnKey("^i", "RowInsert")
-        xlsApp.OnKey("^y", "RowDelete")
+        xlsApp.OnKey("^i", WpDefine.Act_RowInsert)
+        xlsApp.OnKey("^y", WpDefine.Act_RowDelete)
 
-        xlsApp.OnKey("^+c", "ItemCopy")
-        xlsApp.OnKey("^+v", "ItemPaste")
+        xlsApp.OnKey("^+c", WpDefine.Act_ItemCopy)
+        xlsApp.OnKey("^+v", WpDefine.Act_ItemPaste)
 
-        xlsApp.OnKey("^+z", "ObjectUndo")
+        xlsApp.OnKey("^+z", WpDefine.Act_ObjectUndo)
 
-        xlsApp.OnKey("^q", "BookSaveClose")
-        xlsApp.OnKey("^+q", "BookUnSaveClose")
+        xlsApp.OnKey("^q", WpDefine.Act_BookSaveClose)
+        xlsApp.OnKey("^+q", WpDefine.Act_BookUnSaveClose)
 
     End Sub
 End Class

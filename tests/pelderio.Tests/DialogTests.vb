@@ -2,8 +2,8 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' The jobs that run without Excel: the item pickers (P5), the dates dialog (P6), the word list
-''' (P16, P17) and the error log (P21), through the dialogs as WpDialogs and WpWordList open them.
+''' The jobs that run without Excel: the item pickers, the dates dialog, the word list and the
+''' error log, through the dialogs as WpDialogs and WpWordList open them.
 ''' </summary>
 Public Class DialogTests
 

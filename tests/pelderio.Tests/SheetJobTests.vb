@@ -2,8 +2,8 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' One test for each sheet job (P1–P15, P17–P20), on the Excel stand-in as the workbook's macros
-''' call pelderio: each job answers success and the test checks what it did.
+''' One test for each sheet job, on the Excel stand-in as the workbook's macros call pelderio:
+''' each job answers success and the test checks what it did.
 ''' </summary>
 Public Class SheetJobTests
 
@@ -27,12 +27,12 @@ Public Class SheetJobTests
     End Function
 
     <Fact>
-    Public Sub P01_TemplateBookIsRecognised()
+    Public Sub TemplateBookIsRecognised()
         Assert.Equal(True, _pablic.WpIsTemplateBookCheck(_book))
     End Sub
 
     <Fact>
-    Public Sub P02_BookIsClosedWithOrWithoutSaving()
+    Public Sub BookIsClosedWithOrWithoutSaving()
         _sheet.Copy(Before:=_sheet)
         Done(_pablic.WpBookSaveClose(_book))
         Assert.Equal(New String() {"工程表"}, CType(_book.Sheets, Object()).Select(Function(s) CStr(s.Name)))
@@ -48,7 +48,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P03_UndoGivesBackTheSheetBeforeTheLastChange()
+    Public Sub UndoGivesBackTheSheetBeforeTheLastChange()
         Done(_pablic.WpDraw(WpDrawType.WpKouteiLineSolid, Selected("F10:J10")))
         Done(_pablic.WpUndo(_sheet))
         Assert.Equal(0, _book.Sheets("工程表").Shapes.Count)
@@ -57,7 +57,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P04_ScheduleLineIsDrawnUnderTheLastRowOfTheSelection()
+    Public Sub ScheduleLineIsDrawnUnderTheLastRowOfTheSelection()
         _app.ActiveWindow.Zoom = 85
         Done(_pablic.WpDraw(WpDrawType.WpKouteiLineSolid, Selected("F10:J10")))
         Dim lines As Object() = CType(_sheet.Shapes, IEnumerable).Cast(Of Object)().OrderBy(Function(s) s.Left).ToArray()
@@ -75,7 +75,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P04_EachDeleteTypeRemovesItsKindOfItemInsideTheRange()
+    Public Sub EachDeleteTypeRemovesItsKindOfItemInsideTheRange()
         Done(_pablic.WpDraw(WpDrawType.WpKouteiLineSolid, Selected("F10:G10")))
         Done(_pablic.WpDraw(WpDrawType.WpLeftSymbol, Selected("F10:G10")))
         Done(_pablic.WpDraw(WpDrawType.WpRightSymbol, Selected("F10:G10")))
@@ -92,7 +92,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P05_ItemChosenInTheDialogIsDrawn()
+    Public Sub ItemChosenInTheDialogIsDrawn()
         Answer(Of FrmKouteiItem)(Sub(f) PressKey(f, Keys.D2))
         Done(_pablic.WpChoiseAndDrawKouteiItem(Selected("F10:G10")))
         Answer(Of FrmNetworkItem)(Sub(f) PressKey(f, Keys.D5))
@@ -107,7 +107,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P06_DatesAreSetAndTheCalendarFollowsTheStartDate()
+    Public Sub DatesAreSetAndTheCalendarFollowsTheStartDate()
         Answer(Of FrmDates)(Sub(f)
                                 f.DateTimePicker2.Value = New Date(2026, 12, 6)
                                 f.BtnOk.PerformClick()
@@ -118,7 +118,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P07_BookIsExportedAsPdf()
+    Public Sub BookIsExportedAsPdf()
         Dim pdf As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".pdf")
         Answer(Of Form)(Sub(f)
                             f.Controls.OfType(Of ComboBox)().First(Function(c) c.Text = "Book1.pdf").Text = pdf
@@ -130,7 +130,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P08_HolidayShadingIsSetAndRemoved()
+    Public Sub HolidayShadingIsSetAndRemoved()
         Done(_pablic.WpAmikakeHoliday(Selected("H12")))
         Assert.Equal(-4162, _sheet.Range("H9").Interior.Pattern)
         Assert.Equal(8421631, _sheet.Range("H38").Interior.PatternColor)
@@ -139,7 +139,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P09_RowSeparatorsAreDrawn()
+    Public Sub RowSeparatorsAreDrawn()
         Done(_pablic.WpRowDivide(_sheet, WpRowDivideType.WpRowDivide4Line))
         Assert.Equal(1, _sheet.Range("B12").Borders(9).LineStyle)
         Assert.Equal(1, _sheet.Range("AI16").Borders(9).Weight)
@@ -147,13 +147,13 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P10_PrintPreviewIsAsked()
+    Public Sub PrintPreviewIsAsked()
         Done(_pablic.WpPrintPreview(_sheet))
         Assert.Equal(New String() {"PrintOut 工程表 copies=1 preview=True"}, _app.Printed)
     End Sub
 
     <Fact>
-    Public Sub P11_TitleIsFrozenAboveAndLeftOfTheDrawingArea()
+    Public Sub TitleIsFrozenAboveAndLeftOfTheDrawingArea()
         _app.ActiveWindow.ScrollRow = 12
         Done(_pablic.WpHyoudaiKotei(_sheet))
         Assert.Equal({8, 5}, {CInt(_app.ActiveWindow.SplitRow), CInt(_app.ActiveWindow.SplitColumn)})
@@ -163,7 +163,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P12_SheetFontIsChanged()
+    Public Sub SheetFontIsChanged()
         Done(_pablic.WpChangeSheetFontFamilyMityou(_sheet))
         Assert.Equal("ＭＳ 明朝", _sheet.Range("B10").Font.Name)
         Done(_pablic.WpChangeSheetFontFamilyGothic(_sheet))
@@ -171,7 +171,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P13_ItemsArePastedAtTheSelectionWithoutTheirFormats()
+    Public Sub ItemsArePastedAtTheSelectionWithoutTheirFormats()
         _sheet.Range("B11").Font.Color = 16711680
         _sheet.Range("B21").Font.Color = 255
         Done(_pablic.WpItemCopy(Selected("B10:E11")))
@@ -182,7 +182,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P14_ReadyShapeIsPastedAtTheSelection()
+    Public Sub ReadyShapeIsPastedAtTheSelection()
         Dim shapeSheet As Object = _app.Workbooks.Add().Sheets(1)
         shapeSheet.Shapes.AddShape(5, 0, 0, 60, 30).Name = "ShapeRoundedRectangle"
         Selected("H15")
@@ -193,7 +193,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P15_RowsAreInsertedOrDeletedOnlyInsideTheDrawingArea()
+    Public Sub RowsAreInsertedOrDeletedOnlyInsideTheDrawingArea()
         ' A copy of the sheet, as Excel names it: the areas are registered again under this name.
         _sheet.Name = "工程表 (2)"
         Dim refused As WpResultMessage() = {_pablic.WpRowInsert(Selected("F5:F6")), _pablic.WpRowDelete(Selected("F5:F6"))}
@@ -212,7 +212,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P17_WordFromTheListIsWrittenAcrossOrDown()
+    Public Sub WordFromTheListIsWrittenAcrossOrDown()
         File.Delete(Path.Combine(My.Application.Info.DirectoryPath, "..", "data", "WordList.xml"))
         For Each vertical As Boolean In {False, True}
             Answer(Of FrmWordChoice)(Sub(f)
@@ -227,7 +227,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P18_SheetAreasAreDefinedInTheDialog()
+    Public Sub SheetAreasAreDefinedInTheDialog()
         Dim shown As String = Nothing, stillOpen As Boolean = True
         Answer(Of FrmSheetProperty)(Sub(f)
                                         shown = String.Join(" ", f.TxtDispDayArea.Text, f.TxtMainDrawArea.Text, f.TxtInboxforDay.Text, f.TxtPrintArea.Text)
@@ -247,7 +247,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P19_PictureIsInsertedAtTheActiveCell()
+    Public Sub PictureIsInsertedAtTheActiveCell()
         Dim png As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".png")
         Using bmp As New Drawing.Bitmap(64, 48)
             bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
@@ -266,7 +266,7 @@ Public Class SheetJobTests
     End Sub
 
     <Fact>
-    Public Sub P20_CellMenuKeysAndSheetAreSetUp()
+    Public Sub CellMenuKeysAndSheetAreSetUp()
         Dim ui As New WpUIControler()
         ui.InitializeUI(_app)
         Dim menu As Object = _app.CommandBars("Cell").Controls

@@ -71,9 +71,9 @@ Friend Class WpFunction
         ' A cancelled dialog leaves the file name empty, so nothing is exported.
         If String.IsNullOrEmpty(expfile) Then Exit Sub
 
-        Dim _expFi As New IO.FileInfo(expfile)
+        Dim expFi As New IO.FileInfo(expfile)
         ' The next export starts in the folder just used.
-        My.MySettings.Default.ExportPdfDefPath = _expFi.DirectoryName
+        My.MySettings.Default.ExportPdfDefPath = expFi.DirectoryName
 
         ' PDF出力
         book.Application.ActiveSheet.ExportAsFixedFormat(Type:=WpStyles.XlFixedFormatType.xlTypePDF _
@@ -220,18 +220,18 @@ Friend Class WpFunction
     ''' <remarks></remarks>
     Friend Sub InputAndSetDates(ByVal sheet As Object)
 
-        Dim _shtProp As New WpSheetProperties(sheet, False)
-        Dim crDt As String = _shtProp.DispCreateDate _
-                   , stDt As String = _shtProp.DispStartDate _
-                   , edDt As String = _shtProp.DispFinishDate
+        Dim shtProp As New WpSheetProperties(sheet, False)
+        Dim crDt As String = shtProp.DispCreateDate _
+                   , stDt As String = shtProp.DispStartDate _
+                   , edDt As String = shtProp.DispFinishDate
 
         '作成日、着工日、竣工日取得ダイアログの表示
         If String.IsNullOrEmpty(stDt) And String.IsNullOrEmpty(edDt) Then
             Try
                 Dim tmpDt As Date = Now
                 stDt = tmpDt.ToString("yyyyMMdd")
-                Dim workDaysInMonth = (_shtProp.MainDrawAreaColEndIdx - _shtProp.MainDrawAreaColStartIdx)
-                Dim workDays = workDaysInMonth * _shtProp.InboxforDay
+                Dim workDaysInMonth = (shtProp.MainDrawAreaColEndIdx - shtProp.MainDrawAreaColStartIdx)
+                Dim workDays = workDaysInMonth * shtProp.InboxforDay
                 edDt = tmpDt.AddDays(CInt(workDays)).ToString("yyyyMMdd")
             Catch ex As Exception
             End Try
@@ -242,14 +242,14 @@ Friend Class WpFunction
 
         ' Captured before the cells are rewritten. The calendar is rebuilt only when the start
         ' date changes; a new finish date alone leaves the header as is.
-        Dim prevStDt = _shtProp.DispStartDate
+        Dim prevStDt = shtProp.DispStartDate
 
         ' dates(0) is the OK flag; dates(1) to dates(3) use "/" separators, written back with ".".
         If dates(0) Then
             ' DATE設定
-            Dim crDtRng = _shtProp.GetDispCreateDateArea(sheet)
-            Dim stDtRng = _shtProp.GetDispStartDateArea(sheet)
-            Dim edDtRng = _shtProp.GetDispFinishDateArea(sheet)
+            Dim crDtRng = shtProp.GetDispCreateDateArea(sheet)
+            Dim stDtRng = shtProp.GetDispStartDateArea(sheet)
+            Dim edDtRng = shtProp.GetDispFinishDateArea(sheet)
 
             ' 作成日
             crDtRng(1, 1) = String.Format("{0}{1}", WpDefine.SAKUSEI_DATE_TITLE_PRE, Replace(dates(1), "/", "."))
@@ -272,18 +272,18 @@ Friend Class WpFunction
 
     Private Sub ReDateAcquire(ByVal sheet As Object)
         ' A fresh property object is built so the start date just written to the sheet is read.
-        Dim _shtProp As New WpSheetProperties(sheet, False)
+        Dim shtProp As New WpSheetProperties(sheet, False)
 
-        Dim stDate As String = _shtProp.DispStartDate
+        Dim stDate As String = shtProp.DispStartDate
         ' The start date must begin with eight digits in yyyyMMdd order, or CDate throws.
         Dim currentDate As Date = CDate(String.Format("{0}/{1}/{2}" _
                                                       , Mid(stDate, 1, 4) _
                                                       , Mid(stDate, 5, 2) _
                                                       , Mid(stDate, 7, 2)))
         Dim i As Integer
-        Dim monthArea = _shtProp.GetDispMonthArea(sheet)
-        Dim dayArea = _shtProp.GetDispDayArea(sheet)
-        Dim weekArea = _shtProp.GetDispWeekArea(sheet)
+        Dim monthArea = shtProp.GetDispMonthArea(sheet)
+        Dim dayArea = shtProp.GetDispDayArea(sheet)
+        Dim weekArea = shtProp.GetDispWeekArea(sheet)
 
         monthArea.ClearContents()
         dayArea.ClearContents()
@@ -305,33 +305,33 @@ Friend Class WpFunction
             ' Weekday 1 is Sunday. Shading is set or cleared only when a cell spans one day or
             ' more.
             If Weekday(currentDate) = 1 Then
-                If _shtProp.InboxforDay <= 1 Then
+                If shtProp.InboxforDay <= 1 Then
                     AmikakeHolidayProc(sheet _
                                           , False _
                                           , weekArea(1, i).Row _
                                           , weekArea(1, i).Column _
-                                          , _shtProp)
+                                          , shtProp)
                 End If
                 weekArea(1, i).Font.Color = WpDefine.HOLIDAY_FONT_COLOR
             Else
-                If _shtProp.InboxforDay <= 1 Then
+                If shtProp.InboxforDay <= 1 Then
                     AmikakeHolidayProc(sheet _
                                           , True _
                                           , weekArea(1, i).Row _
                                           , weekArea(1, i).Column _
-                                          , _shtProp)
+                                          , shtProp)
                 End If
                 weekArea(1, i).Font.Color = WpDefine.DEFAULT_FONT_COLOR
             End If
 
             ' A zero or negative cells-per-day value stops after the first column. Otherwise the
             ' date would never advance, or the fractional loop below would never reach 1.
-            If _shtProp.InboxforDay <= 0 Then Exit Sub
-            If (_shtProp.InboxforDay >= 1) Then
-                currentDate = currentDate.AddDays(_shtProp.InboxforDay)
+            If shtProp.InboxforDay <= 0 Then Exit Sub
+            If (shtProp.InboxforDay >= 1) Then
+                currentDate = currentDate.AddDays(shtProp.InboxforDay)
             Else
                 ' 一週間を7セルで定義している
-                Dim interval As Double = _shtProp.InboxforDay
+                Dim interval As Double = shtProp.InboxforDay
                 ' With several cells per day, this loop advances the outer counter i itself,
                 ' filling the extra columns of the same day. With 0.5, one extra column is taken,
                 ' interval reaches 1.0 and the date moves one day. Those extra columns get shading
@@ -342,20 +342,20 @@ Friend Class WpFunction
                     ' Stops as soon as the header runs out of columns in the middle of a day.
                     If i > dayArea.Columns.Count Then Exit Sub
 
-                    interval += _shtProp.InboxforDay
+                    interval += shtProp.InboxforDay
                     If Weekday(currentDate) = 1 Then
                         AmikakeHolidayProc(sheet _
                                               , False _
                                               , weekArea(1, i).Row _
                                               , weekArea(1, i).Column _
-                                              , _shtProp)
+                                              , shtProp)
                         weekArea(1, i).Font.Color = WpDefine.HOLIDAY_FONT_COLOR
                     Else
                         AmikakeHolidayProc(sheet _
                                               , True _
                                               , weekArea(1, i).Row _
                                               , weekArea(1, i).Column _
-                                              , _shtProp)
+                                              , shtProp)
                         weekArea(1, i).Font.Color = WpDefine.DEFAULT_FONT_COLOR
                     End If
                 End While
@@ -371,7 +371,7 @@ Friend Class WpFunction
 
 
     Friend Sub HyoudaiKotei(ByVal sheet As Object, ByVal isFix As Boolean)
-        Dim _shtProp As New WpSheetProperties(sheet, False)
+        Dim shtProp As New WpSheetProperties(sheet, False)
         Dim sel = sheet.Application.Selection
         Dim scrollRowOrg As Integer = sheet.Application.ActiveWindow.ScrollRow
 
@@ -379,7 +379,7 @@ Friend Class WpFunction
             ' Scrolling to row 1 first makes the split fall at the top-left of the main drawing
             ' area, not at a scrolled position. The selection and scroll are restored afterward.
             sheet.Application.ActiveWindow.ScrollRow = 1
-            Dim mainArea = _shtProp.GetMainDrawArea(sheet)
+            Dim mainArea = shtProp.GetMainDrawArea(sheet)
             mainArea.Select()
             sheet.Application.ActiveWindow.FreezePanes = True
             sel.Select()
@@ -418,22 +418,22 @@ Friend Class WpFunction
     ''' <param name="rngSelection">行挿入位置(複数可)</param>
     ''' <remarks></remarks>
     Friend Sub RowInsert(ByRef rngSelection As Object)
-        Dim _sheet = rngSelection.Parent
-        Dim _shtProp As New WpSheetProperties(_sheet, False)
+        Dim sheet = rngSelection.Parent
+        Dim shtProp As New WpSheetProperties(sheet, False)
         Dim selStartRow As Integer = rngSelection.Row
         Dim selEndRow As Integer = selStartRow + rngSelection.Rows.Count - 1
-        Dim copyColStart As Integer = _shtProp.DetailAreaColStartIdx
-        Dim copyColEnd As Integer = _shtProp.MainDrawAreaColEndIdx
+        Dim copyColStart As Integer = shtProp.DetailAreaColStartIdx
+        Dim copyColEnd As Integer = shtProp.MainDrawAreaColEndIdx
         Dim dstStartRow As Integer
         Dim dstEndRow As Integer
         Dim rowCount As Integer
         Dim rng As Object
 
         ' 行挿入位置を調べる
-        If Not (_shtProp.MainDrawAreaRowStartIdx <= selStartRow _
-            And _shtProp.MainDrawAreaRowStartIdx <= selEndRow _
-            And _shtProp.MainDrawAreaRowEndIdx >= selStartRow _
-            And _shtProp.MainDrawAreaRowEndIdx >= selEndRow) _
+        If Not (shtProp.MainDrawAreaRowStartIdx <= selStartRow _
+            And shtProp.MainDrawAreaRowStartIdx <= selEndRow _
+            And shtProp.MainDrawAreaRowEndIdx >= selStartRow _
+            And shtProp.MainDrawAreaRowEndIdx >= selEndRow) _
             Then
             Throw New Exception(Resources.Messages.INVALIDRANGE)
         End If
@@ -443,8 +443,8 @@ Friend Class WpFunction
         rngSelection = Nothing
 
         ' 選択範囲と同じ行数を挿入する
-        rng = _sheet.Range(_sheet.Cells(selStartRow, copyColStart) _
-                         , _sheet.Cells(selEndRow, copyColEnd))
+        rng = sheet.Range(sheet.Cells(selStartRow, copyColStart) _
+                         , sheet.Cells(selEndRow, copyColEnd))
         rng.Insert(Shift:=WpStyles.XlDirection.xlDown, CopyOrigin:=WpStyles.XlInsertFormatOrigin.xlFormatFromLeftOrAbove)
         If System.Runtime.InteropServices.Marshal.IsComObject(rng) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
         rng = Nothing
@@ -454,11 +454,11 @@ Friend Class WpFunction
         ' Only the columns from the detail area to the main drawing area shift. With main rows 10
         ' to 40 and rows 12 to 14 inserted, rows 38 to 40 were pushed to 41 to 43. Deleting them
         ' keeps the frame at rows 10 to 40 and leaves content below it in place.
-        dstStartRow = _shtProp.MainDrawAreaRowEndIdx + 1
+        dstStartRow = shtProp.MainDrawAreaRowEndIdx + 1
         dstEndRow = dstStartRow + rowCount - 1
 
-        rng = _sheet.Range(_sheet.Cells(dstStartRow, copyColStart) _
-                         , _sheet.Cells(dstEndRow, copyColEnd))
+        rng = sheet.Range(sheet.Cells(dstStartRow, copyColStart) _
+                         , sheet.Cells(dstEndRow, copyColEnd))
 
         ' 押し出された行を先に削除する
         _wpDraw.DeleteRangeAll(rng)
@@ -469,36 +469,36 @@ Friend Class WpFunction
         rng = Nothing
 
         ' 挿入した行を選択
-        rng = _sheet.Range(_sheet.Cells(selStartRow, copyColStart) _
-                         , _sheet.Cells(selEndRow, copyColEnd))
+        rng = sheet.Range(sheet.Cells(selStartRow, copyColStart) _
+                         , sheet.Cells(selEndRow, copyColEnd))
         rngSelection = rng
         rng.Select()
 
 
         '入力欄情報（セル位置など）を更新
-        _shtProp.ResetSheetPropertyes(_sheet)
+        shtProp.ResetSheetPropertyes(sheet)
     End Sub
 
     ''' <summary>工程表シートから、行を削除する</summary>
     ''' <param name="rngSelection">行削除位置(複数可)</param>
     ''' <remarks></remarks>
     Friend Sub RowDelete(ByRef rngSelection As Object)
-        Dim _sheet = rngSelection.Parent
-        Dim _shtProp As New WpSheetProperties(_sheet, False)
+        Dim sheet = rngSelection.Parent
+        Dim shtProp As New WpSheetProperties(sheet, False)
         Dim selStartRow As Integer = rngSelection.Row
         Dim selEndRow As Integer = selStartRow + rngSelection.Rows.Count - 1
-        Dim copyColStart As Integer = _shtProp.DetailAreaColStartIdx
-        Dim copyColEnd As Integer = _shtProp.MainDrawAreaColEndIdx
+        Dim copyColStart As Integer = shtProp.DetailAreaColStartIdx
+        Dim copyColEnd As Integer = shtProp.MainDrawAreaColEndIdx
         Dim dstStartRow As Integer
         Dim dstEndRow As Integer
         Dim rowCount As Integer
         Dim rng As Object
 
         ' 行削除位置を調べる
-        If Not (_shtProp.MainDrawAreaRowStartIdx <= selStartRow _
-            And _shtProp.MainDrawAreaRowStartIdx <= selEndRow _
-            And _shtProp.MainDrawAreaRowEndIdx >= selStartRow _
-            And _shtProp.MainDrawAreaRowEndIdx >= selEndRow) _
+        If Not (shtProp.MainDrawAreaRowStartIdx <= selStartRow _
+            And shtProp.MainDrawAreaRowStartIdx <= selEndRow _
+            And shtProp.MainDrawAreaRowEndIdx >= selStartRow _
+            And shtProp.MainDrawAreaRowEndIdx >= selEndRow) _
             Then
             Throw New Exception(Resources.Messages.INVALIDRANGE)
         End If
@@ -508,8 +508,8 @@ Friend Class WpFunction
         rngSelection = Nothing
 
         ' 選択範囲を削除する
-        rng = _sheet.Range(_sheet.Cells(selStartRow, copyColStart) _
-                         , _sheet.Cells(selEndRow, copyColEnd))
+        rng = sheet.Range(sheet.Cells(selStartRow, copyColStart) _
+                         , sheet.Cells(selEndRow, copyColEnd))
         _wpDraw.DeleteRangeAll(rng)
         ' セルを削除後シフトアップ
         rng.Delete(Shift:=WpStyles.XlDirection.xlUp)
@@ -520,25 +520,25 @@ Friend Class WpFunction
         rowCount = selEndRow - selStartRow + 1
         ' After deleting rows 12 to 14 from main rows 10 to 40, this inserts 3 rows at 38 to 40.
         ' Content that moved up from below the frame goes back to rows 41 and down.
-        dstStartRow = _shtProp.MainDrawAreaRowEndIdx + 1 - rowCount
+        dstStartRow = shtProp.MainDrawAreaRowEndIdx + 1 - rowCount
         dstEndRow = dstStartRow + rowCount - 1
 
-        rng = _sheet.Range(_sheet.Cells(dstStartRow, copyColStart) _
-                         , _sheet.Cells(dstEndRow, copyColEnd))
+        rng = sheet.Range(sheet.Cells(dstStartRow, copyColStart) _
+                         , sheet.Cells(dstEndRow, copyColEnd))
         rng.Insert(Shift:=WpStyles.XlDirection.xlDown, CopyOrigin:=WpStyles.XlInsertFormatOrigin.xlFormatFromLeftOrAbove)
         If System.Runtime.InteropServices.Marshal.IsComObject(rng) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rng)
         rng = Nothing
 
 
         ' 削除位置を選択
-        rng = _sheet.Range(_sheet.Cells(selStartRow, copyColStart) _
-                         , _sheet.Cells(selEndRow, copyColEnd))
+        rng = sheet.Range(sheet.Cells(selStartRow, copyColStart) _
+                         , sheet.Cells(selEndRow, copyColEnd))
         rngSelection = rng
         rng.Select()
 
 
         '入力欄情報（セル位置など）を更新
-        _shtProp.ResetSheetPropertyes(_sheet)
+        shtProp.ResetSheetPropertyes(sheet)
 
     End Sub
 
